@@ -1,0 +1,57 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents tsbPrintData As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbUndo As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbRedo As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbKeyRight As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbKeyDown As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbKeyStop As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbOrderM As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbOrderSC As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbOrderT1 As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbOrderC1 As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbSureHour As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbSureData As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbToMain As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaD7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents Toolbar1 As System.Windows.Forms.ToolStrip
+    Public WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Public WithEvents tsbSaveM As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmPrintTableT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintTableC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintTableF As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintSepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmPrintTableT1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintTableC1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintTableF1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPrintSepa2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmPrintB As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbPrintM As System.Windows.Forms.ToolStripDropDownButton
+    Public WithEvents tsSepaM2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbBack As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbNext As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbBookMark As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbRestore As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbReplay As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbJustifyT As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbJustifyC As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbJustifyF As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbVerifyT As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbVerifyC As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbVerifyF As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbParaModify1 As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbParaModify2 As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbParaModify3 As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsbParaModify4 As System.Windows.Forms.ToolStripButton
+End Class

@@ -1,0 +1,57 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ContextMenuStripM As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
+    Public WithEvents pumMove As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumMoveSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPopUp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumPushDown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPushSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPushManual As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumKomaRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumUpKomaPush As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumUpKomaRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumUpKomaCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumUpKomaScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumTableT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumTName0 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumTableC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumCName0 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumSameKoma As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaNo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaK As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuParaModifyR1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyR7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuParaModifyRAuto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpResist As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuHelpRemove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpVerUp As System.Windows.Forms.ToolStripMenuItem
+End Class

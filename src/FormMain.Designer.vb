@@ -1,0 +1,56 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuModifySepa2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuMove As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMoveSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPopUp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuModifySepa3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuPushDown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPushSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPushManual As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuModifySepa4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuKomaRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKomaCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKomaScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuModifySepa5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGPopUp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGFixCancel As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGFlexCancel As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGSepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGPush As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGSepa2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuGRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGReproduce As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuGScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MenuModifyG As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MenuModify As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTableT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTableC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTableF As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTableMT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewSepa2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuUpKoma As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKomaData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewSepa3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuLabelT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLabelC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLabelF As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuViewSepa4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuLabelS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLabelB As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLabelR As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MenuView As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTryNew As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTryContinue As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTrySepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuToData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTry As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMainSepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuJustifyT As System.Windows.Forms.ToolStripMenuItem
+End Class

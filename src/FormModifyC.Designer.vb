@@ -1,0 +1,121 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormModifyC
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If components IsNot Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    Public WithEvents Combo1 As System.Windows.Forms.ComboBox
+    Public WithEvents HScroll1 As System.Windows.Forms.HScrollBar
+    Public WithEvents VScroll1 As System.Windows.Forms.VScrollBar
+    Public WithEvents Picture2 As System.Windows.Forms.PictureBox
+    Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+    Public WithEvents Label1 As System.Windows.Forms.Label
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Combo1 = New System.Windows.Forms.ComboBox()
+        Me.HScroll1 = New System.Windows.Forms.HScrollBar()
+        Me.VScroll1 = New System.Windows.Forms.VScrollBar()
+        Me.Picture2 = New System.Windows.Forms.PictureBox()
+        Me.Picture1 = New System.Windows.Forms.PictureBox()
+        Me.Label1 = New System.Windows.Forms.Label()
+        CType(Me.Picture2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.Picture1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Combo1
+        '
+        Me.Combo1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.Combo1.Location = New System.Drawing.Point(0, 0)
+        Me.Combo1.Name = "Combo1"
+        Me.Combo1.Size = New System.Drawing.Size(105, 20)
+        Me.Combo1.TabIndex = 1
+        '
+        'HScroll1
+        '
+        Me.HScroll1.LargeChange = 1
+        Me.HScroll1.Location = New System.Drawing.Point(8, 256)
+        Me.HScroll1.Maximum = 32767
+        Me.HScroll1.Minimum = 1
+        Me.HScroll1.Name = "HScroll1"
+        Me.HScroll1.Size = New System.Drawing.Size(161, 17)
+        Me.HScroll1.TabIndex = 3
+        Me.HScroll1.Value = 1
+        '
+        'VScroll1
+        '
+        Me.VScroll1.LargeChange = 1
+        Me.VScroll1.Location = New System.Drawing.Point(192, 16)
+        Me.VScroll1.Maximum = 32767
+        Me.VScroll1.Minimum = 1
+        Me.VScroll1.Name = "VScroll1"
+        Me.VScroll1.Size = New System.Drawing.Size(17, 121)
+        Me.VScroll1.TabIndex = 2
+        Me.VScroll1.Value = 1
+        '
+        'Picture2
+        '
+        Me.Picture2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Picture2.Location = New System.Drawing.Point(8, 216)
+        Me.Picture2.Name = "Picture2"
+        Me.Picture2.Size = New System.Drawing.Size(161, 41)
+        Me.Picture2.TabIndex = 2
+        Me.Picture2.TabStop = False
+        '
+        'Picture1
+        '
+        Me.Picture1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.Picture1.Location = New System.Drawing.Point(0, 16)
+        Me.Picture1.Name = "Picture1"
+        Me.Picture1.Size = New System.Drawing.Size(177, 121)
+        Me.Picture1.TabIndex = 0
+        Me.Picture1.TabStop = False
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(8, 200)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(107, 12)
+        Me.Label1.TabIndex = 5
+        Me.Label1.Text = "▼未代入コマ(12コマ)"
+        '
+        'FormModifyC
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(234, 316)
+        Me.Controls.Add(Me.Combo1)
+        Me.Controls.Add(Me.HScroll1)
+        Me.Controls.Add(Me.VScroll1)
+        Me.Controls.Add(Me.Picture2)
+        Me.Controls.Add(Me.Picture1)
+        Me.Controls.Add(Me.Label1)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FormModifyC"
+        Me.Text = "クラス時間表"
+        CType(Me.Picture2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.Picture1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class
