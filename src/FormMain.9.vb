@@ -9,69 +9,67 @@ Partial Friend Class FormMain
 
     Private Sub SetIni()
 
-        With VBMy
-            .ToolbarF = True
+        VBMy.ToolbarF = True
 
-            .ScreenFontName = "ＭＳ ゴシック"
-            .ScreenFontSize = 9
+        VBMy.ScreenFontName = "ＭＳ ゴシック"
+        VBMy.ScreenFontSize = 9
 
-            .TitleFontName = "ＭＳ ゴシック"
-            .TitleFontSize = 12
+        VBMy.TitleFontName = "ＭＳ ゴシック"
+        VBMy.TitleFontSize = 12
 
-            .PrinterFontName = "ＭＳ 明朝"
-            .PrinterFontSize = 9
+        VBMy.PrinterFontName = "ＭＳ 明朝"
+        VBMy.PrinterFontSize = 9
 
-            .PaperKind = "B4"
-            .Landscape = False
+        VBMy.PaperKind = "B4"
+        VBMy.Landscape = False
 
-            .MarginTopM = MForm
-            .MarginBottomM = MForm
-            .MarginLeftM = MForm
-            .MarginRightM = MForm
+        VBMy.MarginTopM = MForm
+        VBMy.MarginBottomM = MForm
+        VBMy.MarginLeftM = MForm
+        VBMy.MarginRightM = MForm
 
-            .FreeForeColor = RGB(255, 255, 255)
-            .FreeForeColor2 = RGB(0, 255, 0)
-            .FreeBackColor = RGB(0, 128, 128)
+        VBMy.FreeForeColor = RGB(255, 255, 255)
+        VBMy.FreeForeColor2 = RGB(0, 255, 0)
+        VBMy.FreeBackColor = RGB(0, 128, 128)
 
-            .FixForeColor = RGB(0, 0, 0)
-            .FixForeColor2 = RGB(0, 255, 0)
-            .FixBackColor = RGB(159, 159, 159)
+        VBMy.FixForeColor = RGB(0, 0, 0)
+        VBMy.FixForeColor2 = RGB(0, 255, 0)
+        VBMy.FixBackColor = RGB(159, 159, 159)
 
 
-            .FlexForeColor = RGB(255, 255, 255)
-            .FlexForeColor2 = RGB(0, 255, 0)
-            .FlexBackColor = RGB(0, 50, 50)
+        VBMy.FlexForeColor = RGB(255, 255, 255)
+        VBMy.FlexForeColor2 = RGB(0, 255, 0)
+        VBMy.FlexBackColor = RGB(0, 50, 50)
 
-            .MarkForeColor = RGB(255, 255, 255)
-            .MarkForeColor2 = RGB(0, 255, 0)
-            .MarkBackColor = RGB(255, 128, 64)
+        VBMy.MarkForeColor = RGB(255, 255, 255)
+        VBMy.MarkForeColor2 = RGB(0, 255, 0)
+        VBMy.MarkBackColor = RGB(255, 128, 64)
 
-            .MovedForeColor = RGB(255, 255, 255)
-            .MovedForeColor2 = RGB(0, 255, 0)
-            .MovedBackColor = RGB(255, 64, 64)
+        VBMy.MovedForeColor = RGB(255, 255, 255)
+        VBMy.MovedForeColor2 = RGB(0, 255, 0)
+        VBMy.MovedBackColor = RGB(255, 64, 64)
 
-            .PicForeColor = RGB(255, 255, 255)
-            .PicBackColor = RGB(0, 0, 0)
+        VBMy.PicForeColor = RGB(255, 255, 255)
+        VBMy.PicBackColor = RGB(0, 0, 0)
 
-            .TitleColor = RGB(255, 255, 255)
+        VBMy.TitleColor = RGB(255, 255, 255)
 
-            .LineColor = RGB(0, 255, 0)
+        VBMy.LineColor = RGB(0, 255, 0)
 
-            .PosColor = RGB(255, 255, 0)
+        VBMy.PosColor = RGB(255, 255, 0)
 
-            .LenT = 8
-            .LenC = 6
-            .LenF = 6
-            .LenS = 6
-            .LenK = 6
+        VBMy.LenT = 8
+        VBMy.LenC = 6
+        VBMy.LenF = 6
+        VBMy.LenS = 6
+        VBMy.LenK = 6
 
-            ' NFile must equal the number of UserFileName entries filled below, 1 to 4.
-            .NFile = 4
-            .UserFileName(1) = Path.Combine(SysPath, "高校サンプル.ttd")
-            .UserFileName(2) = Path.Combine(SysPath, "高校サンプル.ttm")
-            .UserFileName(3) = Path.Combine(SysPath, "中学サンプル.ttd")
-            .UserFileName(4) = Path.Combine(SysPath, "中学サンプル.ttm")
-        End With
+        ' NFile must equal the number of UserFileName entries filled below, 1 to 4.
+        VBMy.NFile = 4
+        VBMy.UserFileName(1) = Path.Combine(SysPath, "高校サンプル.ttd")
+        VBMy.UserFileName(2) = Path.Combine(SysPath, "高校サンプル.ttm")
+        VBMy.UserFileName(3) = Path.Combine(SysPath, "中学サンプル.ttd")
+        VBMy.UserFileName(4) = Path.Combine(SysPath, "中学サンプル.ttm")
     End Sub
 
     ''' <summary>

@@ -567,7 +567,7 @@ Module TTD
 
     Private Function MsgOrder() As Integer
 
-        Return CInt(MsgBox("コマデータが割付順になっていません。" & vbCrLf & MessOrder, MsgBoxStyle.Information + MsgBoxStyle.YesNoCancel, "時間番"))
+        Return CInt(MsgBox("コマデータが割付順になっていません。" & vbCrLf & MessOrder, MsgBoxStyle.Information Or MsgBoxStyle.YesNoCancel, "時間番"))
 
         '　変換結果
 
@@ -888,7 +888,7 @@ Module TTD
 
                     If A1 = 1 Then
 
-                        WK = MsgBox("固定コマは先頭になければなりません。" & vbCrLf & MessOrder, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "時間番")
+                        WK = MsgBox("固定コマは先頭になければなりません。" & vbCrLf & MessOrder, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, "時間番")
 
                         If WK = vbYes Then
 
@@ -1471,7 +1471,7 @@ Module TTD
             W = "下記のデータを追加しました。" & vbCrLf & W _
                  & "データを確認しますか？"
 
-            WK = MsgBox(W, MsgBoxStyle.Information + MsgBoxStyle.YesNo, "時間番")
+            WK = MsgBox(W, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "時間番")
 
             If WK = vbYes Then
 
