@@ -1,0 +1,113 @@
+Imports System.Collections.Generic
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program as its start does (My.MyApplication.Run, which makes FormMain the main form)
+''' on one UI thread, and runs test code on that thread, where the program's default form
+''' instances live. Modal windows that open meanwhile (message boxes, the program's dialogs) are
+''' handed to the answers the test queued, in order; one that no answer waits for is noted in
+''' Unexpected and closed with Cancel.
+''' </summary>
+Friend Module UI
+    Public Main As FormMain
+    ''' <summary>The text of every message box shown, in order.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Unexpected As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Action(Of Form))
+    Private ReadOnly Seen As New HashSet(Of Form)
+    Private Watch As Timer
+
+    Public Sub Start()
+        If Main IsNot Nothing Then Return
+        Dim T As New Threading.Thread(
+            Sub()
+                Watch = New Timer With {.Interval = 30}
+                AddHandler Watch.Tick, AddressOf Answer
+                Watch.Start()
+                Dim App As New Global.TT.My.MyApplication
+                App.Run(New String() {})
+            End Sub)
+        T.SetApartmentState(Threading.ApartmentState.STA)
+        T.IsBackground = True
+        T.Start()
+        Dim Limit As Date = Now.AddSeconds(60)
+        Do While Main Is Nothing
+            If Now > Limit Then Throw New TimeoutException("FormMain did not come up")
+            Threading.Thread.Sleep(50)
+            SyncLock Seen
+                For Each F As Form In Application.OpenForms
+                    If TypeOf F Is FormMain AndAlso F.Visible Then Main = F
+                Next
+            End SyncLock
+        Loop
+    End Sub
+
+    ''' <summary>Runs the action on the program's UI thread; its exceptions reach the test.</summary>
+    Public Sub Run(ByVal Act As Action)
+        Start()
+        Main.Invoke(Act)
+    End Sub
+
+    Public Function [Get](Of T)(ByVal Fn As Func(Of T)) As T
+        Start()
+        Return CType(Main.Invoke(Fn), T)
+    End Function
+
+    ''' <summary>The next modal window (a message box) is closed with this result.</summary>
+    Public Sub Reply(ByVal Result As DialogResult)
+        SyncLock Answers
+            Answers.Enqueue(Sub(F) F.DialogResult = Result)
+        End SyncLock
+    End Sub
+
+    ''' <summary>The next modal window must be a T; the action fills it in and closes it.</summary>
+    Public Sub OnDialog(Of T As Form)(ByVal Act As Action(Of T))
+        SyncLock Answers
+            Answers.Enqueue(
+                Sub(F)
+                    If TypeOf F Is T Then
+                        Act(CType(F, T))
+                    Else
+                        Unexpected.Add(F.GetType.Name & ": " & TextOf(F))
+                        F.DialogResult = DialogResult.Cancel
+                    End If
+                End Sub)
+        End SyncLock
+    End Sub
+
+    ''' <summary>Drops queued answers and the notes of earlier tests.</summary>
+    Public Sub Reset()
+        SyncLock Answers
+            Answers.Clear()
+        End SyncLock
+        Messages.Clear()
+        Unexpected.Clear()
+    End Sub
+
+    Private Function TextOf(ByVal F As Form) As String
+        Dim Fi = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(Fi Is Nothing, F.Text, CStr(Fi.GetValue(F)))
+    End Function
+
+    Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Open As New List(Of Form)
+        For Each F As Form In Application.OpenForms
+            If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then Open.Add(F)
+        Next
+        For Each F As Form In Open
+            Seen.Add(F)
+            If F.GetType.Name = "MessageBoxForm" Then Messages.Add(TextOf(F))
+            Dim Act As Action(Of Form) = Nothing
+            SyncLock Answers
+                If Answers.Count > 0 Then Act = Answers.Dequeue()
+            End SyncLock
+            If Act Is Nothing Then
+                Unexpected.Add(F.GetType.Name & ": " & TextOf(F))
+                F.DialogResult = DialogResult.Cancel
+            Else
+                Act(F)
+            End If
+        Next
+    End Sub
+End Module
