@@ -18,6 +18,8 @@ Friend Module UI
     Private ReadOnly Seen As New HashSet(Of Form)
     Private Watch As Timer
 
+    Private App As Threading.Thread
+
     Public Sub Start()
         If Main IsNot Nothing Then Return
         Dim T As New Threading.Thread(
@@ -31,6 +33,7 @@ Friend Module UI
         T.SetApartmentState(Threading.ApartmentState.STA)
         T.IsBackground = True
         T.Start()
+        App = T
         Dim Limit As Date = Now.AddSeconds(60)
         Do While Main Is Nothing
             If Now > Limit Then Throw New TimeoutException("FormMain did not come up")
@@ -41,6 +44,15 @@ Friend Module UI
                 Next
             End SyncLock
         Loop
+    End Sub
+
+    ''' <summary>Quits the program through its main window's close, as a user does, and starts it again.</summary>
+    Public Sub Restart()
+        Start()
+        Main.BeginInvoke(New Action(AddressOf Main.Close))
+        If Not App.Join(60000) Then Throw New TimeoutException("the program did not quit")
+        Main = Nothing
+        Start()
     End Sub
 
     ''' <summary>Runs the action on the program's UI thread; its exceptions reach the test.</summary>
