@@ -1000,6 +1000,7 @@ Module VBMy
                 ChangeFileExt()
             End If
         Catch
+            srClose()
             FileClose()
             MsgOkE(ErrorToString())
             OkF = False
