@@ -239,6 +239,9 @@ Friend Class FormModifyC
         End Select
     End Sub
     Private Sub VScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+        ' Mono raises ValueChanged already when InitializeComponent sets Minimum, before the combo
+        ' has items.
+        If Combo1.Items.Count = 0 Then Exit Sub
         '---------------------------
         'VScroll1の値が変化した時の動作
         '---------------------------

@@ -139,7 +139,9 @@ Friend Class FormModifyF
 	End Sub
 	
 	Private Sub VScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
-		
+		' Mono raises ValueChanged already when InitializeComponent sets Minimum, before the combo
+		' has items.
+		If Combo1.Items.Count = 0 Then Exit Sub
 		GetText()
 		TextF = False
 		Text2.Visible = False
