@@ -23,11 +23,13 @@ Partial Module TTM
     End Sub
 
     Public Sub ShowFormModifyMT()
-        Throw New NotImplementedException()
+        FormModifyMT.Show()
+        FormModifyMT.Activate()
     End Sub
 
     Public Sub ShowFormModifyMC()
-        Throw New NotImplementedException()
+        FormModifyMC.Show()
+        FormModifyMC.Activate()
     End Sub
 End Module
 
