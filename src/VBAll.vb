@@ -96,7 +96,7 @@ Partial Module VBAll
             K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Classes\" & Ext)
             K.SetValue("", ProgID) : K.Close()
             K = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Classes\" & ProgID & "\shell\open\command")
-            K.SetValue("", """" & Application.ExecutablePath & """ ""%1""") : K.Close()
+            K.SetValue("", """" & System.Reflection.Assembly.GetExecutingAssembly.Location & """ ""%1""") : K.Close()
         Catch ex As Exception
         End Try
     End Sub
@@ -165,7 +165,6 @@ Partial Module VBAll
         If TypeOf C1 Is CheckBox Or TypeOf C1 Is RadioButton Then X += SystemInformation.MenuCheckSize.Width + 3
         Dim P As Point = C2.Parent.PointToClient(C1.Parent.PointToScreen(New Point(X, C1.Top + (C1.Height - C2.Height) \ 2)))
         C2.Location = P
-        C2.Width = TextRenderer.MeasureText(Mid(S, I, J - I), C1.Font, Size.Empty, Flags).Width
         C2.BringToFront()
         N = J
     End Sub

@@ -11,6 +11,12 @@ Imports System.Collections.Generic
 ''' </summary>
 Friend Module UI
     Public Main As FormMain
+    ''' <summary>The program's default form instances (valid on the UI thread).</summary>
+    Public ReadOnly Property Forms As Global.TT.My.MyProject.MyForms
+        Get
+            Return Global.TT.My.MyProject.Forms
+        End Get
+    End Property
     ''' <summary>The text of every message box shown, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Unexpected As New List(Of String)
@@ -46,12 +52,13 @@ Friend Module UI
         Loop
     End Sub
 
-    ''' <summary>Quits the program through its main window's close, as a user does, and starts it again.</summary>
-    Public Sub Restart()
+    ''' <summary>Quits the program through its main window's close, as a user does, runs Between (if any), and starts it again.</summary>
+    Public Sub Restart(Optional ByVal Between As Action = Nothing)
         Start()
         Main.BeginInvoke(New Action(AddressOf Main.Close))
         If Not App.Join(60000) Then Throw New TimeoutException("the program did not quit")
         Main = Nothing
+        If Between IsNot Nothing Then Between()
         Start()
     End Sub
 
