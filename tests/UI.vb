@@ -11,12 +11,20 @@ Imports System.Collections.Generic
 ''' </summary>
 Friend Module UI
     Public Main As FormMain
+    ''' <summary>The program's default form instances (valid on the UI thread).</summary>
+    Public ReadOnly Property Forms As Global.TT.My.MyProject.MyForms
+        Get
+            Return Global.TT.My.MyProject.Forms
+        End Get
+    End Property
     ''' <summary>The text of every message box shown, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Unexpected As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Action(Of Form))
     Private ReadOnly Seen As New HashSet(Of Form)
     Private Watch As Timer
+
+    Private App As Threading.Thread
 
     Public Sub Start()
         If Main IsNot Nothing Then Return
@@ -31,6 +39,7 @@ Friend Module UI
         T.SetApartmentState(Threading.ApartmentState.STA)
         T.IsBackground = True
         T.Start()
+        App = T
         Dim Limit As Date = Now.AddSeconds(60)
         Do While Main Is Nothing
             If Now > Limit Then Throw New TimeoutException("FormMain did not come up")
@@ -41,6 +50,16 @@ Friend Module UI
                 Next
             End SyncLock
         Loop
+    End Sub
+
+    ''' <summary>Quits the program through its main window's close, as a user does, runs Between (if any), and starts it again.</summary>
+    Public Sub Restart(Optional ByVal Between As Action = Nothing)
+        Start()
+        Main.BeginInvoke(New Action(AddressOf Main.Close))
+        If Not App.Join(60000) Then Throw New TimeoutException("the program did not quit")
+        Main = Nothing
+        If Between IsNot Nothing Then Between()
+        Start()
     End Sub
 
     ''' <summary>Runs the action on the program's UI thread; its exceptions reach the test.</summary>
