@@ -94,7 +94,12 @@ Partial Module VBAll
         ' Versions are compared as "d.dd" strings, as the file loader does.
         If NewVer > FileVer Then
             If MsgYesNo("最新版 Ver" & NewVer & " があります（お使いのバージョンは Ver" & FileVer & "）。" & vbCrLf & "ホームページを開きますか？") = vbYes Then
-                FormMain.mnuHomePage.PerformClick()
+                ' Without a browser on the host the start would end here, so the failure is only told.
+                Try
+                    FormMain.mnuHomePage.PerformClick()
+                Catch ex As Exception
+                    MsgOkE("ホームページを開けませんでした。" & vbCrLf & ex.Message)
+                End Try
             End If
         ElseIf Not F Then
             MsgOkI("最新版は Ver" & NewVer & " です。" & vbCrLf & "お使いのバージョン（Ver" & FileVer & "）は最新です。")
