@@ -4,18 +4,28 @@
 ''' registered.
 ''' </summary>
 Public Class LicenceTests
-    Private Shared ReadOnly DayText As Func(Of Integer, String) = Function(N) Today.AddDays(N).ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+    Private Shared Function DayText(ByVal N As Integer) As String
+        Return Today.AddDays(N).ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+    End Function
 
-    ' Runs Act on the UI thread with a stored setting replaced, then puts the old value back.
+    ' Runs Act with a stored setting replaced, then puts the old value back and reads it anew.
     Private Shared Sub WithSetting(ByVal Section As String, ByVal Key As String, ByVal Value As String, ByVal Act As Action)
         Dim Old As String = GetSetting(ProjectSubFolder, Section, Key, vbNullChar)
         SaveSetting(ProjectSubFolder, Section, Key, Value)
         Try
-            UI.Run(Act)
+            Act()
         Finally
             If Old = vbNullChar Then DeleteSetting(ProjectSubFolder, Section, Key) Else SaveSetting(ProjectSubFolder, Section, Key, Old)
             UI.Run(Sub() GetID())
         End Try
+    End Sub
+
+    ' UI.Start returns once FormMain is visible, which under Mono is before its Load has ended;
+    ' a call through the UI thread waits for that end.
+    Private Shared Sub Begin()
+        UI.Start()
+        UI.Run(Sub() Application.DoEvents())
+        UI.Reset()
     End Sub
 
     ' The next dialog is an InputBox: type S and press OK.
@@ -31,33 +41,24 @@ Public Class LicenceTests
             End Sub)
     End Sub
 
-    Private Shared Sub Begin()
-        UI.Start()
-        UI.Reset()
-    End Sub
-
     Private Shared Function VersionFile(ByVal V As String) As String
         Dim P As String = IO.Path.GetTempFileName()
         IO.File.WriteAllText(P, V & vbCrLf)
         Return New Uri(P).AbsoluteUri
     End Function
 
+    Private Shared Sub Click(ByVal M As ToolStripMenuItem)
+        UI.Run(Sub() M.PerformClick())
+    End Sub
+
     <Fact>
     Public Sub CaptionAndVersionShowTheUnregisteredUser()
         Begin()
-        WithSetting("User", "FirstDate", DayText(0),
-            Sub()
-                GetID()
-                Assert.False(RightUserF Or UsableA Or ServerF)
-                Assert.True(UsableB)
-                Assert.Equal("未登録ユーザー", UserName)
-                Assert.Contains("【未登録ユーザー様】", UI.Main.Text)
-                UI.Reply(DialogResult.OK)
-                UI.Main.mnuHelpVersion.PerformClick()
-            End Sub)
-        Assert.Single(UI.Messages)
-        Assert.Contains("時間番  Ver" & FileVer, UI.Messages(0))
-        Assert.Contains("未登録ユーザー 様", UI.Messages(0))
+        Assert.Contains("【未登録ユーザー様】", UI.Get(Function() UI.Main.Text))
+        Assert.False(UI.Get(Function() RightUserF Or UsableA Or ServerF))
+        UI.Reply(DialogResult.OK)
+        Click(UI.Main.mnuHelpVersion)
+        Assert.Equal("時間番  Ver" & FileVer & vbCrLf & vbCrLf & "未登録ユーザー 様", UI.Messages.Single)
     End Sub
 
     <Fact>
@@ -66,13 +67,10 @@ Public Class LicenceTests
         Type("") : UI.Reply(DialogResult.OK)
         Type("山田太郎") : Type("") : UI.Reply(DialogResult.OK)
         Type("山田太郎") : Type("ABCD-EFGH-1234") : UI.Reply(DialogResult.OK)
-        UI.Run(Sub()
-                   For i = 1 To 3 : UI.Main.mnuHelpResist.PerformClick() : Next
-               End Sub)
+        For i = 1 To 3 : Click(UI.Main.mnuHelpResist) : Next
         Assert.Empty(UI.Unexpected)
         Assert.Equal({"ユーザー名が入力されていません。", "製品キーが入力されていません。"}, UI.Messages.GetRange(0, 2))
-        Assert.StartsWith("製品の登録ができませんでした。", UI.Messages(2))
-        Assert.Contains("受け付けません", UI.Messages(2))
+        Assert.Equal("製品の登録ができませんでした。" & vbCrLf & "ライセンスサーバー（代替）は登録を受け付けません。", UI.Messages(2))
         Assert.False(UI.Get(Function() RightUserF Or UsableA))
         Assert.Contains("【未登録ユーザー様】", UI.Get(Function() UI.Main.Text))
         Assert.Equal("", GetSetting(ProjectSubFolder, "User", "Name", ""))
@@ -81,23 +79,24 @@ Public Class LicenceTests
     <Fact>
     Public Sub AStoredNameAndKeyDoNotRegisterWithoutTheLicenceServer()
         Begin()
-        WithSetting("User", "Key", "ABCD-EFGH-1234",
+        WithSetting("User", "Name", "山田太郎",
             Sub()
-                SaveSetting(ProjectSubFolder, "User", "Name", "山田太郎")
-                GetID()
-                SaveSetting(ProjectSubFolder, "User", "Name", "")
-                Assert.False(RightUserF Or UsableA)
-                Assert.Equal("未登録ユーザー", UserName)
+                WithSetting("User", "Key", "ABCD-EFGH-1234",
+                    Sub()
+                        UI.Restart()
+                        Assert.False(UI.Get(Function() RightUserF Or UsableA))
+                        Assert.Contains("【未登録ユーザー様】", UI.Get(Function() UI.Main.Text))
+                    End Sub)
             End Sub)
     End Sub
 
     <Fact>
     Public Sub NewAssignmentIsAllowedInTheTrialAndRefusedAfterIt()
         Begin()
-        ' 新規割付 as its menu item runs it; the first day past the trial is day 30.
+        ' 新規割付 as its menu item runs it, after a start on the given first-start date.
         Dim TryNew = Sub()
-                         GetID()
-                         GetType(FormMain).GetMethod("MenuMTry_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(UI.Main, {UI.Main.mnuTryNew, EventArgs.Empty})
+                         UI.Restart()
+                         UI.Run(Sub() GetType(FormMain).GetMethod("MenuMTry_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(UI.Main, {UI.Main.mnuTryNew, EventArgs.Empty}))
                      End Sub
         Dim Shown As Boolean
         UI.OnDialog(Of FormAssignPause)(Sub(F)
@@ -110,12 +109,13 @@ Public Class LicenceTests
         UI.Reply(DialogResult.OK)
         WithSetting("User", "FirstDate", DayText(-30), TryNew)
         Assert.Equal({"試用期間を過ぎたため、コマの新規割付はできません。"}, UI.Messages)
+        Assert.Empty(UI.Unexpected)
         ' A first-start date in the future or unreadable is no trial either.
         For Each S In {DayText(1), "abc"}
-            WithSetting("User", "FirstDate", S, Sub()
-                                                    GetID()
-                                                    Assert.False(UsableB Or UsableA)
-                                                End Sub)
+            WithSetting("User", "FirstDate", S, Sub() Assert.False(UI.Get(Function()
+                                                                              GetID()
+                                                                              Return UsableB Or UsableA
+                                                                          End Function)))
         Next
     End Sub
 
@@ -124,18 +124,18 @@ Public Class LicenceTests
         Begin()
         Dim Stub As String = New Uri(IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "TTVersion.txt"))).AbsoluteUri
         UI.Reply(DialogResult.No)
-        WithSetting("VerUp", "VerUpURL", VersionFile("9.99"), AddressOf UI.Main.mnuHelpVerUp.PerformClick)
+        WithSetting("VerUp", "VerUpURL", VersionFile("9.99"), Sub() Click(UI.Main.mnuHelpVerUp))
         Assert.Equal("最新版 Ver9.99 があります（お使いのバージョンは Ver" & FileVer & "）。" & vbCrLf & "ホームページを開きますか？", UI.Messages.Single)
         UI.Reset() : UI.Reply(DialogResult.OK)
-        WithSetting("VerUp", "VerUpURL", Stub, AddressOf UI.Main.mnuHelpVerUp.PerformClick)
+        WithSetting("VerUp", "VerUpURL", Stub, Sub() Click(UI.Main.mnuHelpVerUp))
         Assert.Equal("最新版は Ver8.13 です。" & vbCrLf & "お使いのバージョン（Ver" & FileVer & "）は最新です。", UI.Messages.Single)
         UI.Reset() : UI.Reply(DialogResult.OK)
-        WithSetting("VerUp", "VerUpURL", Stub & ".none", AddressOf UI.Main.mnuHelpVerUp.PerformClick)
+        WithSetting("VerUp", "VerUpURL", Stub & ".none", Sub() Click(UI.Main.mnuHelpVerUp))
         Assert.StartsWith("最新版の情報を取得できませんでした。", UI.Messages.Single)
         ' The start check stays silent when nothing is new or the source can't be read.
         UI.Reset()
-        WithSetting("VerUp", "VerUpURL", Stub, Sub() VerUp(True))
-        WithSetting("VerUp", "VerUpURL", Stub & ".none", Sub() VerUp(True))
+        WithSetting("VerUp", "VerUpURL", Stub, Sub() UI.Run(Sub() VerUp(True)))
+        WithSetting("VerUp", "VerUpURL", Stub & ".none", Sub() UI.Run(Sub() VerUp(True)))
         Assert.Empty(UI.Messages)
         Assert.Empty(UI.Unexpected)
     End Sub
@@ -143,22 +143,23 @@ Public Class LicenceTests
     <Fact>
     Public Sub StartCheckRunsOnlyWhenItsMenuItemIsChecked()
         Begin()
-        Dim Was As String = GetSetting(ProjectSubFolder, "VerUp", "StartVerUpF", "True")
-        ' Two clicks of 起動時に最新版を確認 go through both states, each saved at once.
-        WithSetting("VerUp", "VerUpURL", VersionFile("9.99"),
+        WithSetting("VerUp", "StartVerUpF", "True",
             Sub()
-                For i = 1 To 2
-                    Dim N As Integer = UI.Messages.Count
-                    UI.Main.mnuHelpStartVerUp.PerformClick()
-                    Dim C As Boolean = UI.Main.mnuHelpStartVerUp.Checked
-                    Assert.Equal(C.ToString, GetSetting(ProjectSubFolder, "VerUp", "StartVerUpF", ""))
-                    If C Then UI.Reply(DialogResult.No)
-                    StartVerUp()
-                    Assert.Equal(If(C, 1, 0), UI.Messages.Count - N)
-                Next
+                WithSetting("VerUp", "VerUpURL", VersionFile("9.99"),
+                    Sub()
+                        UI.Restart(Sub() UI.Reply(DialogResult.No))
+                        Dim Limit As Date = Now.AddSeconds(20)
+                        Do While UI.Messages.Count = 0 And Now < Limit : Threading.Thread.Sleep(50) : Loop
+                        Assert.StartsWith("最新版 Ver9.99 があります", UI.Messages.Single)
+                        ' Unchecking 起動時に最新版を確認 is kept, and the next start does not check.
+                        Click(UI.Main.mnuHelpStartVerUp)
+                        UI.Restart()
+                        Assert.False(UI.Get(Function() UI.Main.mnuHelpStartVerUp.Checked))
+                        Assert.Single(UI.Messages)
+                    End Sub)
             End Sub)
-        SaveSetting(ProjectSubFolder, "VerUp", "StartVerUpF", Was)
-        UI.Run(Sub() UI.Main.mnuHelpStartVerUp.Checked = CBool(Was))
+        UI.Restart()
+        UI.Run(Sub() Application.DoEvents())
         Assert.Empty(UI.Unexpected)
     End Sub
 End Class
