@@ -50,6 +50,8 @@ Friend Module UI
                 Next
             End SyncLock
         Loop
+        ' Runs once the message loop pumps, that is after FormMain's Load.
+        Main.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
 
     ''' <summary>Quits the program through its main window's close, as a user does, runs Between (if any), and starts it again.</summary>
