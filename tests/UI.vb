@@ -127,7 +127,12 @@ Friend Module UI
                 Unexpected.Add(F.GetType.Name & ": " & TextOf(F))
                 F.DialogResult = DialogResult.Cancel
             Else
-                Act(F)
+                Try
+                    Act(F)
+                Catch ex As Exception
+                    Unexpected.Add(F.GetType.Name & ": " & ex.Message)
+                    If F.Visible Then F.DialogResult = DialogResult.Cancel
+                End Try
             End If
         Next
     End Sub
