@@ -74,7 +74,11 @@ Public Class FileTests
 
     ''' <summary>Starts the program again from an unchanged state, in data mode.</summary>
     Private Shared Sub Fresh()
-        UI.Run(Sub() WriteF = False)
+        UI.Run(Sub()
+                   WriteF = False
+                   ' 起動時に最新版を確認 off, so the restarts ask nothing.
+                   If UI.Main.mnuHelpStartVerUp.Checked Then UI.Main.mnuHelpStartVerUp.PerformClick()
+               End Sub)
         UI.Restart()
         UI.Reset()
     End Sub
