@@ -191,13 +191,13 @@ NEXTDAY1:
                     ' The page count is the number of row blocks, rounded up, times the number of
                     ' strips. Example: PA=1, PB=25, KomaN=10 gives (24+10)\10=3 blocks; with 3
                     ' strips that makes 9 pages.
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 ' Pages are ordered with the strip changing fastest. All strips of one block of
                 ' rows print on consecutive pages before the next block starts. Example: with 3
                 ' strips and KomaN=10, page 5 gives IX=1 and XB2=(4\3)*10+1=11.
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = ColN(IX)
@@ -263,10 +263,10 @@ NEXTDAY2:
                         ColN(DaySepN) = UCol
                         N1 = ND + 1
                     Loop Until N1 > NDay
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = ColN(IX)
@@ -322,10 +322,10 @@ NEXTDAY3:
                         ColN(DaySepN) = UCol
                         N1 = ND + 1
                     Loop Until N1 > NDay
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = ColN(IX)
@@ -700,10 +700,10 @@ NEXTDAY1:
                         RowN(DaySepN) = UCol
                         N1 = ND + 1
                     Loop Until N1 > NDay
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = RowN(IX)
@@ -773,10 +773,10 @@ NEXTDAY2:
                         RowN(DaySepN) = UCol
                         N1 = ND + 1
                     Loop Until N1 > NDay
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = RowN(IX)
@@ -834,10 +834,10 @@ NEXTDAY3:
                         RowN(DaySepN) = UCol
                         N1 = ND + 1
                     Loop Until N1 > NDay
-                    PageN = (PB - PA + KomaN) \ KomaN * (DaySepN + 1)
+                    PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)
-                XB2 = (PageNo - 1) \ (DaySepN + 1) * KomaN + 1
+                XB2 = ((PageNo - 1) \ (DaySepN + 1)) * KomaN + 1
                 N1 = DayS(IX)
                 ND = DayE(IX)
                 UCol = RowN(IX)
