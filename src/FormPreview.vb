@@ -1,11 +1,14 @@
 Option Strict Off
 Option Explicit On
 Friend Class FormPreview
+    ' The document's own print controller, for the printing that may follow the preview.
+    Dim PrintController As Printing.PrintController
 
     Private Sub FormPreview_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         LoadForm(Me, Nothing)
         ' The same document comes back after its settings were changed, so the pages are made
         ' again; SetPageN gives the count once the last one is drawn.
+        PrintController = PrintPreviewControl1.Document.PrintController
         updPage.Value = 1
         PrintPreviewControl1.StartPage = 0
         PrintPreviewControl1.InvalidatePreview()
@@ -17,6 +20,8 @@ Friend Class FormPreview
     End Sub
 
     Private Sub FormPreview_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Making the pages may leave the preview's controller in the document (Mono does).
+        PrintPreviewControl1.Document.PrintController = PrintController
         SaveForm(Me, Nothing)
     End Sub
 

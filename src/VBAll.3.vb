@@ -156,7 +156,7 @@ Partial Module VBAll
     ''' <summary>
     ''' Clipboard tables for TTP: ClipT is built line by line, cells separated by tabs. A cell
     ''' holding several lines (joined by vbLf) is quoted, so that a spreadsheet keeps it in one
-    ''' cell.
+    ''' cell; a cell whose lines are all empty stays empty.
     ''' </summary>
     Public Function JointTop(ByVal S As String) As String
         If InStr(S, vbLf) > 0 Then S = """" & Replace(S, """", """""") & """"
@@ -168,11 +168,11 @@ Partial Module VBAll
     End Sub
 
     Public Sub JointCell2(ByRef Line As String, ByVal S1 As String, ByVal S2 As String)
-        JointCell(Line, S1 & vbLf & S2)
+        JointCell(Line, If(S1 & S2 = "", "", S1 & vbLf & S2))
     End Sub
 
     Public Sub JointCell3(ByRef Line As String, ByVal S1 As String, ByVal S2 As String, ByVal S3 As String)
-        JointCell(Line, S1 & vbLf & S2 & vbLf & S3)
+        JointCell(Line, If(S1 & S2 & S3 = "", "", S1 & vbLf & S2 & vbLf & S3))
     End Sub
 
     Public Sub JointLine(ByVal Line As String)
