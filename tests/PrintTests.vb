@@ -9,6 +9,8 @@ Public Class PrintTests
     ''' <summary>Each test leaves the program started afresh, with nothing unsaved, for the tests after it.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Fresh()
+        ' A real start begins with nothing changed; the restart in this process keeps the flag.
+        UI.Run(Sub() WriteF = False)
     End Sub
     ''' <summary>The program started again (the save question answered No; what the start says is let be).</summary>
     Private Shared Sub Fresh()
