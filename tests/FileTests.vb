@@ -72,21 +72,10 @@ Public Class FileTests
         Assert.Equal(System.IO.File.ReadAllBytes(F), System.IO.File.ReadAllBytes(F2))
     End Sub
 
-    ''' <summary>Starts the program again from an unchanged state, in data mode.</summary>
-    Private Shared Sub Fresh()
-        UI.Run(Sub()
-                   WriteF = False
-                   ' 起動時に最新版を確認 off, so the restarts ask nothing.
-                   If UI.Main.mnuHelpStartVerUp.Checked Then UI.Main.mnuHelpStartVerUp.PerformClick()
-               End Sub)
-        UI.Restart()
-        UI.Reset()
-    End Sub
-
     <Fact>
     Public Sub DataFileComesBackAfterRestartByMenuAndRecentList()
         Dim F As String = TempName("data.ttd")
-        Fresh()
+        UI.Fresh()
         UI.Run(Sub()
                    EnterData()
                    FileName = F
@@ -121,7 +110,7 @@ Public Class FileTests
     <Fact>
     Public Sub TimetableFileReopensWithItsTablesAndMode()
         Dim F As String = TempName("table.ttm"), F3 As String = TempName("append.ttm")
-        Fresh()
+        UI.Fresh()
         UI.Run(Sub() EnterData())
         ToMain()
         UI.Run(Sub()
@@ -185,7 +174,7 @@ Public Class FileTests
             "1", "SenA  1-1   1-2",
             "1", "KokugoSugaku",
             "1", "Ongaku"}) & vbCrLf)
-        Fresh()
+        UI.Fresh()
         OpenByMenu(F)
         UI.Run(Sub()
                    Assert.Equal(cModeData, ModeNo)
@@ -207,7 +196,7 @@ Public Class FileTests
     Public Sub UnreadableFilesGiveTheLoadersMessage()
         Dim F As String = TempName("cut.ttm"), Bad As String = TempName("notes.txt")
         System.IO.File.WriteAllText(Bad, "hello" & vbCrLf)
-        Fresh()
+        UI.Fresh()
         UI.Run(Sub() EnterData())
         ToMain()
         UI.Run(Sub()
@@ -229,7 +218,7 @@ Public Class FileTests
                End Sub)
         Assert.Equal(3, UI.Messages.Count)
         Assert.Empty(UI.Unexpected)
-        Fresh() ' (a file dialog answers once per start of the program)
+        UI.Fresh() ' (a file dialog answers once per start of the program)
         OpenByMenu(Bad, DialogResult.OK)
         UI.Run(Sub() Assert.False(OkF))
         Assert.Equal(1, UI.Messages.Count)

@@ -4,28 +4,10 @@
 ''' reached through TTP's own print routines only.
 ''' </summary>
 Public Class PrintTests
-    Implements IDisposable
-
-    ''' <summary>Each test leaves the program started afresh, with nothing unsaved, for the tests after it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Fresh()
-        ' A real start begins with nothing changed; the restart in this process keeps the flag.
-        UI.Run(Sub() WriteF = False)
-    End Sub
-    ''' <summary>The program started again (the save question answered No; what the start says is let be).</summary>
-    Private Shared Sub Fresh()
-        UI.Start()
-        UI.Reset()
-        ' Asked twice for now: FormLabel_FormClosed fails on a list that was never shown, and Mono
-        ' answers that failure by quitting once more.
-        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No) : UI.Reply(DialogResult.No)
-        UI.Restart()
-        UI.Reset()
-    End Sub
 
     ''' <summary>
     ''' Opens a data sheet through its menu, deletes what it holds and pastes the rows (comma
-    ''' separated cells) at its first row. (A restart keeps the data of the run before.)
+    ''' separated cells) at its first row. 
     ''' </summary>
     Private Shared Sub Paste(ByVal No As Integer, ByVal Rows As String())
         ' Each sheet is opened once per program run: under Mono a sheet activated again does not
@@ -67,7 +49,7 @@ Public Class PrintTests
     ''' its dialogs as they come.
     ''' </summary>
     Private Shared Sub MakeTimetable()
-        Fresh()
+        UI.Fresh()
         Paste(FormNoA, {"田中,国語,1-1,4", "鈴木,数学,1-1,3", "佐藤,英語,1-2,4,,LL教室", "田中,国語,1-2,2", "鈴木,数学,1-2,2"})
         Paste(FormNoT, {"田中,6", "鈴木,5", "佐藤,4"})
         Paste(FormNoC, {"1-1,7", "1-2,8"})
@@ -140,7 +122,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub DataSheetPreviewShowsItsPagesWithTheHeaderAndPrintsThem()
-        Fresh()
+        UI.Fresh()
         Teachers(100)
         Dim Before = PdfFiles()
         Dim Done As Integer
@@ -176,7 +158,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub OnlyTheSelectedRowsArePrinted()
-        Fresh()
+        UI.Fresh()
         Teachers(5)
         UI.Run(Sub() SetSelectRows(FormDataA(FormNoT).DataGridView1, 2, 3))
         Dim Before = PdfFiles()
@@ -198,7 +180,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub TheHoursCheckListIsPrinted()
-        Fresh()
+        UI.Fresh()
         Paste(FormNoA, {"田中,国語,1-1,3"})
         Paste(FormNoT, {"田中,5"})
         Paste(FormNoC, {"1-1,3"})
@@ -222,7 +204,7 @@ Public Class PrintTests
 
     <Fact>
     Public Sub AMarginOutOfRangeIsRefused()
-        Fresh()
+        UI.Fresh()
         Teachers(1)
         Dim Margin As String = Nothing
         UI.OnDialog(Of FormPrintD)(Sub(F)

@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports System.Linq
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -54,25 +55,64 @@ Friend Module UI
         Main.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
 
-    ''' <summary>Quits the program through its main window's close, as a user does, runs Between (if any), and starts it again.</summary>
+    ''' <summary>
+    ''' Quits the program through its main window's close, as a user does, runs Between (if any),
+    ''' and starts it again as a new process would find it: every field of the program's modules
+    ''' goes back to its initial value (the settings the quit stored stay).
+    ''' </summary>
     Public Sub Restart(Optional ByVal Between As Action = Nothing)
         Start()
         Main.BeginInvoke(New Action(AddressOf Main.Close))
-        If Not App.Join(60000) Then Throw New TimeoutException("the program did not quit")
+        If Not App.Join(60000) Then Main = Nothing : Throw New TimeoutException("the program did not quit")
         Main = Nothing
         If Between IsNot Nothing Then Between()
+        ClearModules()
         Start()
     End Sub
 
-    ''' <summary>Runs the action on the program's UI thread; its exceptions reach the test.</summary>
-    Public Sub Run(ByVal Act As Action)
+    ''' <summary>Quits without saving and starts the program afresh, with no data.</summary>
+    Public Sub Fresh()
         Start()
-        Main.Invoke(Act)
+        Reset()
+        If [Get](Function() WriteF) Then Reply(DialogResult.No)
+        Restart()
+        Reset()
+    End Sub
+
+    Private Sub ClearModules()
+        Const Flags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim Modules = GetType(FormMain).Assembly.GetTypes().Where(
+            Function(T) T.IsDefined(GetType(CompilerServices.StandardModuleAttribute), False) AndAlso T.Namespace = "TT").ToList
+        For Each T In Modules
+            For Each F In T.GetFields(Flags)
+                If Not F.IsLiteral Then F.SetValue(Nothing, If(F.FieldType.IsValueType, Activator.CreateInstance(F.FieldType), Nothing))
+            Next
+        Next
+        For Each T In Modules
+            If T.TypeInitializer IsNot Nothing Then T.TypeInitializer.Invoke(Nothing, Nothing)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action on the program's UI thread; its exceptions reach the test. A program that
+    ''' does not answer within two minutes is given up: the next call starts it anew.
+    ''' </summary>
+    Public Sub Run(ByVal Act As Action)
+        [Get](Function()
+                  Act()
+                  Return True
+              End Function)
     End Sub
 
     Public Function [Get](Of T)(ByVal Fn As Func(Of T)) As T
         Start()
-        Return CType(Main.Invoke(Fn), T)
+        Dim R = Main.BeginInvoke(Fn)
+        If Not R.AsyncWaitHandle.WaitOne(120000) Then
+            Main = Nothing
+            ClearModules()
+            Throw New TimeoutException("the program did not answer: " & String.Join(" | ", Unexpected))
+        End If
+        Return CType(Main.EndInvoke(R), T)
     End Function
 
     ''' <summary>The next modal window (a message box) is closed with this result.</summary>
@@ -113,6 +153,8 @@ Friend Module UI
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
         Dim Open As New List(Of Form)
+        ' Mono shows a file dialog again through the same window: a hidden one counts as new.
+        Seen.RemoveWhere(Function(F) Not F.Visible)
         For Each F As Form In Application.OpenForms
             If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then Open.Add(F)
         Next
@@ -127,12 +169,16 @@ Friend Module UI
                 Unexpected.Add(F.GetType.Name & ": " & TextOf(F))
                 F.DialogResult = DialogResult.Cancel
             Else
-                Try
-                    Act(F)
-                Catch ex As Exception
-                    Unexpected.Add(F.GetType.Name & ": " & ex.Message)
-                    If F.Visible Then F.DialogResult = DialogResult.Cancel
-                End Try
+                ' Posted, so that a window the answer opens is answered by a later tick.
+                F.BeginInvoke(New Action(
+                    Sub()
+                        Try
+                            Act(F)
+                        Catch ex As Exception
+                            Unexpected.Add(F.GetType.Name & ": " & ex.Message)
+                            If F.Visible Then F.DialogResult = DialogResult.Cancel
+                        End Try
+                    End Sub))
             End If
         Next
     End Sub
