@@ -239,6 +239,8 @@ Friend Class FormModifyC
         End Select
     End Sub
     Private Sub VScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+        ' Mono raises ValueChanged while the designer sets Minimum, before the combo has items.
+        If Not LoadF Then Exit Sub
         '---------------------------
         'VScroll1の値が変化した時の動作
         '---------------------------

@@ -139,6 +139,8 @@ Friend Class FormModifyF
 	End Sub
 	
 	Private Sub VScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+		' Mono raises ValueChanged while the designer sets Minimum, before the combo has items.
+		If Not LoadF Then Exit Sub
 		
 		GetText()
 		TextF = False

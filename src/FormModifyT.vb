@@ -229,6 +229,8 @@ Friend Class FormModifyT
 	End Sub
 	
 	Private Sub VScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+		' Mono raises ValueChanged while the designer sets Minimum, before the combo has items.
+		If Not LoadF Then Exit Sub
 		' Every teacher change goes through VScroll1.Value, and the combo handler redraws. Its
 		' assignment back to VScroll1 uses the same value and raises no event.
 		PosT = VScroll1.Value
