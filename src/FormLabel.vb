@@ -71,12 +71,18 @@ Friend Class FormLabel
         End If
     End Sub
 
-    Private Sub FormLabel_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormLabel_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Key As String = Me.Name & LabelNo
+        ' Kept while closing, as FormData does: when the main window closes, Mono has disposed the
+        ' grid before FormClosed. A window never shown (ClearTT3 closes them all) has nothing to keep.
+        If Not LoadF Then Exit Sub
         SaveForm(Me, Key)
         SetKeyInt(Key, "ColWidth0", DataGridView1.RowHeadersWidth)
         SetKeyInt(Key, "ColWidth1", DataGridView1.Columns(0).Width)
         If LabelNo < 4 Then SetKeyInt(Key, "ColWidth2", DataGridView1.Columns(1).Width)
+    End Sub
+
+    Private Sub FormLabel_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         LoadF = False
     End Sub
 

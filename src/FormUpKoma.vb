@@ -58,13 +58,19 @@ Friend Class FormUpKoma
         End If
     End Sub
 
-    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormUpKoma_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim K As Integer
+        ' Kept while closing, as FormData does: when the main window closes, Mono has disposed the
+        ' grid before FormClosed. A window never shown (ClearTT3 closes them all) has nothing to keep.
+        If Not LoadF Then Exit Sub
         SaveForm(Me, Nothing)
         SetKeyInt(Me.Name, "ColWidth0", DataGridView1.RowHeadersWidth)
         For K = 1 To 5
             SetKeyInt(Me.Name, "ColWidth" & K, DataGridView1.Columns(K - 1).Width)
         Next
+    End Sub
+
+    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         LoadF = False
     End Sub
 

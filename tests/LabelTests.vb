@@ -6,17 +6,20 @@
 Public Class LabelTests
 
     ''' <summary>
-    ''' Back to data entry if need be, then three teachers, two classes, a room and six lessons
-    ''' (16 periods) through 時間割作成へ and 新規割付, as a user answers the questions.
+    ''' From a new start (leaving the last timetable unsaved), three teachers, two classes, a room
+    ''' and six lessons (16 periods) through 時間割作成へ and 新規割付, as a user answers the questions.
     ''' </summary>
     Private Shared Sub Make()
-        UI.Start()
+        ' Started without the check for a newer version, whose question would come at any time.
+        Dim NoVerUp As Action = Sub() SaveSetting(ProjectSubFolder, "VerUp", "StartVerUpF", "False")
         UI.Reset()
+        If UI.Main Is Nothing Then NoVerUp() : UI.Start()
+        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
+        UI.Restart(NoVerUp)
+        UI.Reset()
+        ' WriteF is the module's and outlives the closed window, so the data entry may ask to save.
+        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
         UI.Run(Sub()
-                   If ModeNo <> cModeData Then
-                       If WriteF Then UI.Reply(DialogResult.No)
-                       UI.Main.mnuToData.PerformClick()
-                   End If
                    For i = 1 To 10
                        For j = 1 To 8 : DataA(i, j) = "" : Next
                        For j = 1 To 6 : DataT(i, j) = "" : Next
@@ -39,8 +42,8 @@ Public Class LabelTests
                End Sub)
         UI.Reply(DialogResult.Yes)      ' コマデータの並べ替え
         UI.Reply(DialogResult.Yes)      ' 新規割付を実行しますか
-        UI.OnDialog(Of FormAssignPause)(Sub(F) F.btnOK.PerformClick())
-        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormAssignPause)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)       ' 割付率
         UI.Run(Sub() UI.Main.mnuToMain.PerformClick())
         UI.Run(Sub()
@@ -51,9 +54,17 @@ Public Class LabelTests
         UI.Reset()
     End Sub
 
-    Private Shared Function Forms() As TT.My.MyProject.MyForms
-        Return TT.My.MyProject.Forms
-    End Function
+    ''' <summary>
+    ''' UI.OnDialog for a dialog the program shows again on the same default instance (FormPara,
+    ''' FormSure, ...): UI remembers every window it answered, so this one is forgotten once closed.
+    ''' </summary>
+    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T))
+        UI.OnDialog(Of T)(Sub(F)
+                              Act(F)
+                              Dim Seen = GetType(UI).GetField("Seen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+                              CType(Seen.GetValue(Nothing), System.Collections.Generic.HashSet(Of Form)).Remove(F)
+                          End Sub)
+    End Sub
 
     ''' <summary>Opens a menu as the user does (its DropDownOpening sets the items) and clicks one item.</summary>
     Private Shared Sub Click(ByVal Menu As ToolStripMenuItem, ByVal Item As ToolStripItem)
@@ -96,7 +107,7 @@ Public Class LabelTests
 
     ''' <summary>Pulls the free lessons of teacher row 1 out with 一括修正 引き抜き and shows 未代入コマ.</summary>
     Private Shared Sub PullOutFirstTeacher()
-        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(1, 1, 1).Activate()
@@ -113,7 +124,7 @@ Public Class LabelTests
                    Click(UI.Main.MenuView, UI.Main.mnuTableT)
                    Click(UI.Main.MenuView, UI.Main.mnuTableC)
                    Click(UI.Main.MenuView, UI.Main.mnuTableF)
-                   Assert.True(Forms.FormModifyT.LoadF And Forms.FormModifyC.LoadF And Forms.FormModifyF.LoadF)
+                   Assert.True(UI.Forms.FormModifyT.LoadF And UI.Forms.FormModifyC.LoadF And UI.Forms.FormModifyF.LoadF)
                    ' The overview tables follow the registration, which a new user has not made.
                    UI.Main.MenuView.ShowDropDown()
                    Assert.Equal(UsableA, UI.Main.mnuTableMT.Enabled)
@@ -123,9 +134,9 @@ Public Class LabelTests
                    Assert.False(UI.Main.mnuLabelB.Enabled Or UI.Main.mnuLabelR.Enabled)
                    UI.Main.MenuView.HideDropDown()
                    ShowFormModifyMT()
-                   Assert.Same(Forms.FormModifyMT, UI.Main.ActiveMdiChild)
+                   Assert.Same(UI.Forms.FormModifyMT, UI.Main.ActiveMdiChild)
                    ShowFormModifyMC()
-                   Assert.Same(Forms.FormModifyMC, UI.Main.ActiveMdiChild)
+                   Assert.Same(UI.Forms.FormModifyMC, UI.Main.ActiveMdiChild)
                    Dim Caption() As String = {"", "教師名", "クラス名", "特別教室名", "科目名"}
                    Dim Count() As Integer = {0, NT, NC, NF, NS}
                    For N = 1 To 4
@@ -143,7 +154,7 @@ Public Class LabelTests
     <Fact>
     Public Sub RenameShowsInTheTablesAndIsUndoneAndRedone()
         Make()
-        UI.OnDialog(Of Form)(Sub(F)
+        Answer(Of Form)(Sub(F)
                                  Box(F).Text = "山本"
                                  F.AcceptButton.PerformClick()
                              End Sub)
@@ -155,7 +166,7 @@ Public Class LabelTests
                    Click(UI.Main.MenuMain, UI.Main.mnuChangeName)
                    Assert.Equal("山本", TName(P))
                    Assert.Equal("山本", L.DataGridView1.Rows(1).Cells(0).Value)
-                   Assert.Contains("山本", Names(Forms.FormModifyT.Combo1))
+                   Assert.Contains("山本", Names(UI.Forms.FormModifyT.Combo1))
                    Assert.Equal(15, DoNo(DoP))
                    UI.Main.mnuBack.PerformClick()
                    Assert.Equal(Old, TName(P))
@@ -168,11 +179,11 @@ Public Class LabelTests
     <Fact>
     Public Sub RenameRefusesAnEmptyAndADuplicateName()
         Make()
-        UI.OnDialog(Of Form)(Sub(F)
+        Answer(Of Form)(Sub(F)
                                  Box(F).Text = "  "
                                  F.AcceptButton.PerformClick()
                              End Sub)
-        UI.OnDialog(Of Form)(Sub(F)
+        Answer(Of Form)(Sub(F)
                                  Box(F).Text = CName(2)
                                  F.AcceptButton.PerformClick()
                              End Sub)
@@ -197,7 +208,7 @@ Public Class LabelTests
         Make()
         UI.Run(Sub()
                    Click(UI.Main.MenuView, UI.Main.mnuTableT)
-                   Dim Before As String = Names(Forms.FormModifyT.Combo1)
+                   Dim Before As String = Names(UI.Forms.FormModifyT.Combo1)
                    Dim T1 As Integer = TNo(1), T2 As Integer = TNo(2), T3 As Integer = TNo(3)
                    Dim L As FormLabel = ShowLabel(1, 1, 2)
                    Click(UI.Main.MenuMain, UI.Main.mnuChangeOrder)
@@ -210,11 +221,11 @@ Public Class LabelTests
                    Assert.Equal({2, 3, 1}, {TP(T1), TP(T2), TP(T3)})
                    Assert.Equal(3, L.DataGridView1.RowCount)
                    Assert.Equal(TName(T3), L.DataGridView1.Rows(0).Cells(0).Value)
-                   Assert.Equal(TName(T3) & "," & TName(T1) & "," & TName(T2), Names(Forms.FormModifyT.Combo1))
+                   Assert.Equal(TName(T3) & "," & TName(T1) & "," & TName(T2), Names(UI.Forms.FormModifyT.Combo1))
                    Assert.Equal(16, DoNo(DoP))
                    UI.Main.mnuBack.PerformClick()
                    Assert.Equal({T1, T2, T3}, {TNo(1), TNo(2), TNo(3)})
-                   Assert.Equal(Before, Names(Forms.FormModifyT.Combo1))
+                   Assert.Equal(Before, Names(UI.Forms.FormModifyT.Combo1))
                    UI.Main.mnuNext.PerformClick()
                    Assert.Equal({T3, T1, T2}, {TNo(1), TNo(2), TNo(3)})
                End Sub)
@@ -267,7 +278,7 @@ Public Class LabelTests
     <Fact>
     Public Sub JustifyAndVerifyRunOverTheRangeChosenInAList()
         Make()
-        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(2, 2, 2)
@@ -275,7 +286,9 @@ Public Class LabelTests
                    Assert.Equal("条件確認－クラス", TitleA)
                    Assert.Equal({2, 2, 2}, {MenuNo, PA, PB})
                End Sub)
-        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        ' 適正化 first offers to save a changed timetable.
+        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
+        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(1, 1, 3)
@@ -290,9 +303,9 @@ Public Class LabelTests
     <Fact>
     Public Sub GroupFixAndReleaseOverTheSelectedTeachers()
         Make()
-        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
-        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    Dim Fixed = Function(T As Integer)
@@ -306,7 +319,7 @@ Public Class LabelTests
                                End Function
                    ShowLabel(1, 1, 2).Activate()
                    Click(UI.Main.MenuModify, UI.Main.mnuGFix)
-                   Assert.Contains("先生から", Forms.FormAssignGroup.Label1.Text)
+                   Assert.Contains("先生から", UI.Forms.FormAssignGroup.Label1.Text)
                    Assert.True(Fixed(TNo(1)) > 0 And Fixed(TNo(2)) > 0)
                    Assert.Equal(0, Fixed(TNo(3)))
                    Click(UI.Main.MenuModify, UI.Main.mnuGFixCancel)
@@ -336,7 +349,7 @@ Public Class LabelTests
                    Next
                End Sub)
         Dim Before As Integer = UI.Get(Function() TTable(T, D1, H1))
-        UI.OnDialog(Of FormSure)(Sub(F)
+        Answer(Of FormSure)(Sub(F)
                                      Assert.Equal(TName(T), F.DataGridView1.Rows(0).Cells(1).Value)
                                      F.btnCancel.PerformClick()
                                  End Sub)
@@ -345,7 +358,7 @@ Public Class LabelTests
                    Assert.Equal(Before, TTable(T, D1, H1))
                    Assert.Equal(0, TTable(T, D2, H2))
                End Sub)
-        UI.OnDialog(Of FormSure)(Sub(F)
+        Answer(Of FormSure)(Sub(F)
                                      SetSelectRows(F.DataGridView1, 1, 1)
                                      F.btnMark3.PerformClick()
                                      F.btnOK.PerformClick()
@@ -370,7 +383,7 @@ Public Class LabelTests
         Make()
         PullOutFirstTeacher()
         UI.Run(Sub()
-                   Dim G As DataGridView = Forms.FormUpKoma.DataGridView1
+                   Dim G As DataGridView = UI.Forms.FormUpKoma.DataGridView1
                    Dim N As Integer = NUpKoma
                    Dim I As Integer = UpKoma(1)
                    Assert.Equal(N, G.RowCount)
@@ -393,13 +406,13 @@ Public Class LabelTests
                    ClickRow(G, 1, MouseButtons.Right)
                    UI.Main.ContextMenuStripM.Close()
                    UI.Main.pumTableT.DropDownItems(0).PerformClick()
-                   Assert.Equal(TName(DAT(I)), Forms.FormModifyT.Combo1.Text)
+                   Assert.Equal(TName(DAT(I)), UI.Forms.FormModifyT.Combo1.Text)
                End Sub)
-        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Run(Sub()
                    Dim N As Integer = NUpKoma
-                   Forms.FormUpKoma.Activate()
-                   ClickRow(Forms.FormUpKoma.DataGridView1, 1, MouseButtons.Right)
+                   UI.Forms.FormUpKoma.Activate()
+                   ClickRow(UI.Forms.FormUpKoma.DataGridView1, 1, MouseButtons.Right)
                    UI.Main.ContextMenuStripM.Close()
                    UI.Main.pumUpKomaPush.PerformClick()
                    Assert.Equal(N - 1, NUpKoma)
@@ -413,17 +426,17 @@ Public Class LabelTests
         PullOutFirstTeacher()
         UI.Run(Sub()
                    Dim I As Integer = UpKoma(1)
-                   Forms.FormUpKoma.Activate()
-                   SetSelectRows(Forms.FormUpKoma.DataGridView1, 1, 1)
+                   UI.Forms.FormUpKoma.Activate()
+                   SetSelectRows(UI.Forms.FormUpKoma.DataGridView1, 1, 1)
                    Click(UI.Main.MenuView, UI.Main.mnuKomaData)
-                   Assert.Same(Forms.FormKomaData, UI.Main.ActiveMdiChild)
-                   Assert.Equal(DataA(I, 1), Forms.FormKomaData.DataGridView1.Rows(0).Cells(0).Value)
-                   Assert.Equal(DataA(I, 2), Forms.FormKomaData.DataGridView1.Rows(0).Cells(1).Value)
+                   Assert.Same(UI.Forms.FormKomaData, UI.Main.ActiveMdiChild)
+                   Assert.Equal(DataA(I, 1), UI.Forms.FormKomaData.DataGridView1.Rows(0).Cells(0).Value)
+                   Assert.Equal(DataA(I, 2), UI.Forms.FormKomaData.DataGridView1.Rows(0).Cells(1).Value)
                    Dim U As Integer = 0
                    For R = 1 To NUpKoma
                        If UpKoma(R) = I Then U = U + 1
                    Next
-                   Assert.Contains("未代入 " & U, Forms.FormKomaData.Label1.Text)
+                   Assert.Contains("未代入 " & U, UI.Forms.FormKomaData.Label1.Text)
                End Sub)
     End Sub
 
@@ -431,12 +444,12 @@ Public Class LabelTests
     Public Sub RepairGoesToDataAdditionAndBackThroughMakeTimetable()
         Make()
         PullOutFirstTeacher()
-        UI.OnDialog(Of FormReturnTTA)(Sub(F) F.btnOK.PerformClick())
+        Answer(Of FormReturnTTA)(Sub(F) F.btnOK.PerformClick())
         UI.Run(Sub()
                    Dim N As Integer = NUpKoma
                    Dim NA0 As Integer = DNA
-                   Forms.FormUpKoma.Activate()
-                   ClickRow(Forms.FormUpKoma.DataGridView1, 1, MouseButtons.Right)
+                   UI.Forms.FormUpKoma.Activate()
+                   ClickRow(UI.Forms.FormUpKoma.DataGridView1, 1, MouseButtons.Right)
                    UI.Main.ContextMenuStripM.Close()
                    UI.Main.pumUpKomaRepair.PerformClick()
                    Assert.Equal(cModeAppend, ModeNo)
@@ -444,8 +457,8 @@ Public Class LabelTests
                    Assert.True(FormDataA(FormNoA).DataGridView1.Rows(NA0).Cells(0).Value > "")
                    UI.Main.mnuToMain.PerformClick()
                    Assert.Equal(cModeMake, ModeNo)
-                   Assert.True(Forms.FormUpKoma.LoadF)
-                   Assert.Equal(NUpKoma, Forms.FormUpKoma.DataGridView1.RowCount)
+                   Assert.True(UI.Forms.FormUpKoma.LoadF)
+                   Assert.Equal(NUpKoma, UI.Forms.FormUpKoma.DataGridView1.RowCount)
                    Assert.Empty(UI.Unexpected)
                End Sub)
     End Sub
