@@ -3,7 +3,7 @@ Option Explicit On
 ''' <summary>
 ''' 未代入コマ: row R shows the unplaced lesson UpKoma(R). A right click opens FormMain's pop-up menu
 ''' with 自動代入, コマ修正, コマ複製 and コマ廃棄 for the selected rows (PA to PB) and the jumps for the
-''' lesson of the current row.
+''' lesson under the mouse.
 ''' </summary>
 Friend Class FormUpKoma
 
@@ -122,7 +122,7 @@ Friend Class FormUpKoma
             .pumTableT.Enabled = True
             .pumTableC.Enabled = True
             .pumKomaData.Enabled = True
-            .SetMenuTC(UpKoma(DataGridView1.CurrentRow.Index + 1))
+            .SetMenuTC(UpKoma(DataGridView1.HitTest(e.X, e.Y).RowIndex + 1))
             .ContextMenuStripM.Show(DataGridView1, e.Location)
         End With
     End Sub

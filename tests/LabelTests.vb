@@ -379,6 +379,34 @@ Public Class LabelTests
     End Sub
 
     <Fact>
+    Public Sub TeacherTablePopUpJumpsToTheClassAndTheLessonData()
+        Make()
+        UI.Run(Sub()
+                   Click(UI.Main.MenuView, UI.Main.mnuTableT)
+                   Dim F As FormModifyT = UI.Forms.FormModifyT
+                   Dim T As Integer = TNo(PosT), D1 As Integer, H1 As Integer
+                   For D = NDay To 1 Step -1
+                       For H = NHour To 1 Step -1
+                           If TTable(T, D, H) > 0 Then D1 = D : H1 = H
+                       Next
+                   Next
+                   Dim I As Integer = GetI(TTable(T, D1, H1))
+                   Dim X As Integer = LineLeft + (3 + (D1 - 1) * KomaL) * CharWidth + 3
+                   Dim Y As Integer = LineTop + (H1 * 2 - 1) * CharHeight + 3
+                   Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                   GetType(Control).GetMethod("OnMouseDown", Flags).Invoke(F.Picture1, {New MouseEventArgs(MouseButtons.Right, 1, X, Y, 0)})
+                   Assert.True(UI.Main.pumSameKoma.Visible And UI.Main.pumKomaData.Visible)
+                   UI.Main.ContextMenuStripM.Close()
+                   UI.Main.pumSameKomaNo.PerformClick()
+                   UI.Main.pumKomaData.PerformClick()
+                   Assert.Equal(TName(T), UI.Forms.FormKomaData.DataGridView1.Rows(0).Cells(0).Value)
+                   Assert.Contains(DayName(D1) & HourName(H1), UI.Forms.FormKomaData.Label1.Text)
+                   UI.Main.pumTableC.DropDownItems(0).PerformClick()
+                   Assert.Equal(GetCName(I), UI.Forms.FormModifyC.Combo1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnplacedListCopiesScrapsAndPlacesWithItsPopUpMenu()
         Make()
         PullOutFirstTeacher()
