@@ -50,6 +50,8 @@ Friend Module UI
                 Next
             End SyncLock
         Loop
+        ' Runs once the message loop pumps, that is after FormMain's Load.
+        Main.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
 
     ''' <summary>Quits the program through its main window's close, as a user does, runs Between (if any), and starts it again.</summary>
@@ -125,7 +127,12 @@ Friend Module UI
                 Unexpected.Add(F.GetType.Name & ": " & TextOf(F))
                 F.DialogResult = DialogResult.Cancel
             Else
-                Act(F)
+                Try
+                    Act(F)
+                Catch ex As Exception
+                    Unexpected.Add(F.GetType.Name & ": " & ex.Message)
+                    If F.Visible Then F.DialogResult = DialogResult.Cancel
+                End Try
             End If
         Next
     End Sub
