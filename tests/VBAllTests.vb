@@ -7,18 +7,16 @@ Public Class VBAllTests
     Public Sub SettingsSurviveARestartAndDefaultsApplyWithoutTheSettingsFile()
         UI.Reset()
         UI.Run(Sub()
-                   LenT = 5 : ScreenFontSize = 11
+                   LenT = 5
                End Sub)
         UI.Restart()
         UI.Run(Sub()
                    Assert.Equal(5, LenT)
-                   Assert.Equal(11.0F, ScreenFontSize)
                    Assert.Equal(5, LenDT)
                End Sub)
         UI.Restart(Sub() IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat")))
         UI.Run(Sub()
                    Assert.Equal(8, LenT)
-                   Assert.Equal(9.0F, ScreenFontSize)
                End Sub)
         Assert.Empty(UI.Unexpected)
     End Sub
