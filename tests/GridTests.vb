@@ -1,0 +1,149 @@
+''' <summary>
+''' Data entry in mode 1: the sheets (FormData), the edit menu, find/replace, FormInputKoma, the
+''' single-lesson input, sorting, label cleanup and the hours check, driven through the menus and
+''' the sheets' own handlers.
+''' </summary>
+Public Class GridTests
+    Private Shared ReadOnly Property Forms As Global.TT.My.MyProject.MyForms
+        Get
+            Return Global.TT.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Opens each menu on the path (so its DropDownOpening runs) and clicks the last item.</summary>
+    Private Shared Sub Click(ByVal ParamArray Path() As ToolStripMenuItem)
+        For I As Integer = 0 To Path.Length - 2
+            Path(I).ShowDropDown()
+        Next
+        Path(Path.Length - 1).PerformClick()
+        For I As Integer = Path.Length - 2 To 0 Step -1
+            Path(I).HideDropDown()
+        Next
+    End Sub
+
+    Private Shared Sub Edit(ByVal Item As ToolStripMenuItem)
+        Click(UI.Main.MenuEdit, Item)
+    End Sub
+
+    Private Shared Function Enabled(ByVal Item As ToolStripMenuItem) As Boolean
+        CType(Item.OwnerItem, ToolStripMenuItem).ShowDropDown()
+        Enabled = Item.Enabled
+        CType(Item.OwnerItem, ToolStripMenuItem).HideDropDown()
+    End Function
+
+    Private Shared Sub Handler(ByVal O As Object, ByVal Name As String, ByVal ParamArray Args() As Object)
+        O.GetType.GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(O, Args)
+    End Sub
+
+    Private Shared Function Center(ByVal D As DataGridView, ByVal R As Integer, ByVal C As Integer) As Drawing.Point
+        Dim Rect As Drawing.Rectangle = D.GetCellDisplayRectangle(C - 1, R - 1, False)
+        Return New Drawing.Point(Rect.X + Rect.Width \ 2, Rect.Y + Rect.Height \ 2)
+    End Function
+
+    ''' <summary>
+    ''' Drops the program's dialogs after use: a closed dialog stays hidden and is shown again on
+    ''' the next ShowDialog, which UI does not answer a second time.
+    ''' </summary>
+    Private Shared Sub DropDialogs()
+        Forms.FormEditSupp = Nothing : Forms.FormEditUse = Nothing : Forms.FormEditAux = Nothing
+        Forms.FormReplace = Nothing : Forms.FormSelectLabel = Nothing
+    End Sub
+
+    ''' <summary>Double-clicks cell (R, C) of the sheet, types S into its editor and commits it.</summary>
+    Private Shared Sub Put(ByVal F As FormData, ByVal R As Integer, ByVal C As Integer, ByVal S As String)
+        F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R - 1).Cells(C - 1)
+        Handler(F, "DataGridView1_CellDoubleClick", F.DataGridView1, New DataGridViewCellEventArgs(C - 1, R - 1))
+        For Each Ctl As Control In F.Controls
+            If Ctl.Visible AndAlso (TypeOf Ctl Is TextBox OrElse TypeOf Ctl Is ComboBox) Then Ctl.Text = S
+        Next
+        F.GetText()
+    End Sub
+
+    ''' <summary>Opens a sheet through its menu item and types the rows ("a,b,,d": empty cells are skipped).</summary>
+    Private Shared Function Sheet(ByVal No As Integer, ByVal Item As ToolStripMenuItem, ByVal ParamArray Lines() As String) As FormData
+        Click(UI.Main.MenuData, Item)
+        Dim F As FormData = FormDataA(No)
+        Application.DoEvents()
+        Assert.Same(F, UI.Main.ActiveMdiChild)
+        For I As Integer = 0 To Lines.Length - 1
+            Dim Cells() As String = Lines(I).Split(","c)
+            For J As Integer = 0 To Cells.Length - 1
+                If Cells(J) <> "" Then Put(F, I + 1, J + 1, Cells(J))
+            Next
+        Next
+        Return F
+    End Function
+
+    Private Shared Function Grid(ByVal F As FormData, ByVal R1 As Integer, ByVal R2 As Integer, Optional ByVal C2 As Integer = 4) As String
+        Return GetBlockData(F.DataGridView1, R1, 1, R2, C2).Replace(vbTab, ",").Replace(vbCrLf, "/")
+    End Function
+
+    Private Shared Sub Cells(ByVal F As FormData, ByVal R1 As Integer, ByVal C1 As Integer, ByVal R2 As Integer, ByVal C2 As Integer)
+        F.DataGridView1.SelectionMode = DataGridViewSelectionMode.CellSelect
+        F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R1 - 1).Cells(C1 - 1)
+        SetSelectCells(F.DataGridView1, R1, C1, R2, C2)
+    End Sub
+
+    ''' <summary>Whole rows, as after a click on the row headers (FormData's MouseDown switches the mode).</summary>
+    Private Shared Sub WholeRows(ByVal F As FormData, ByVal R1 As Integer, ByVal R2 As Integer)
+        Handler(F, "DataGridView1_MouseDown", F.DataGridView1, New MouseEventArgs(MouseButtons.Left, 1, 2, F.DataGridView1.ColumnHeadersHeight + 2, 0))
+        F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R1 - 1).Cells(0)
+        SetSelectRows(F.DataGridView1, R1, R2)
+    End Sub
+
+    ''' <summary>A new data file with teachers, classes, subjects and three lessons.</summary>
+    Private Shared Function NewData() As FormData
+        UI.Reset()
+        ClearTT1()
+        UnitGN = 0 : UnitS = 0 : UnitG = 0
+        Sheet(FormNoT, UI.Main.mnuDataT, "山田,3", "鈴木,2")
+        Sheet(FormNoC, UI.Main.mnuDataC, "1A,3,1", "1B,2,1")
+        Sheet(FormNoS, UI.Main.mnuDataS, "国語", "数学")
+        Return Sheet(FormNoA, UI.Main.mnuDataA, "山田,国語,1A,2", "鈴木,数学,1B,2", "山田,数学,1B,1")
+    End Function
+
+    <Fact>
+    Public Sub DataSheets_NamesAndTheSuppressAndUseEditorsReachTheTables()
+        UI.Run(Sub()
+                   NewData()
+                   Dim T As FormData = Sheet(FormNoT, UI.Main.mnuDataT)
+                   ' 禁止: Space marks day 1 period 1; a cancelled editor leaves the cell alone.
+                   UI.OnDialog(Of FormEditSupp)(Sub(F)
+                                                    Handler(F, "Picture1_PreviewKeyDown", F.Picture1, New PreviewKeyDownEventArgs(Keys.Space))
+                                                    F.btnOK.PerformClick()
+                                                End Sub)
+                   T.DataGridView1.CurrentCell = T.DataGridView1.Rows(0).Cells(2)
+                   Handler(T, "DataGridView1_CellDoubleClick", T.DataGridView1, New DataGridViewCellEventArgs(2, 0))
+                   DropDialogs()
+                   UI.OnDialog(Of FormEditSupp)(Sub(F) F.btnCancel.PerformClick())
+                   Handler(T, "DataGridView1_CellDoubleClick", T.DataGridView1, New DataGridViewCellEventArgs(2, 0))
+                   ' 許容数: at most 2 rooms, 1 on day 1 period 1.
+                   DropDialogs()
+                   Dim F3 As FormData = Sheet(FormNoF, UI.Main.mnuDataF, "理科室")
+                   UI.OnDialog(Of FormEditUse)(Sub(F)
+                                                   F.Text1.Text = "2"
+                                                   Handler(F, "Text1_PreviewKeyDown", F.Text1, New PreviewKeyDownEventArgs(Keys.Tab))
+                                                   F.Text2.Text = "1"
+                                                   Handler(F, "Text2_KeyDown", F.Text2, New KeyEventArgs(Keys.Enter))
+                                                   F.btnOK.PerformClick()
+                                               End Sub)
+                   F3.DataGridView1.CurrentCell = F3.DataGridView1.Rows(0).Cells(1)
+                   Handler(F3, "DataGridView1_CellDoubleClick", F3.DataGridView1, New DataGridViewCellEventArgs(1, 0))
+                   DropDialogs()
+                   Sheet(FormNoB, UI.Main.mnuDataB, "選A")
+                   Sheet(FormNoR, UI.Main.mnuDataG, "1AB,1A,1B")
+                   Sheet(FormNoH, UI.Main.mnuDataBunrui, "実験")
+                   Sheet(FormNoP, UI.Main.mnuDataNoContinue, "国語,数学")
+                   GetDataAll()
+                   Assert.Equal(2, DNT)
+                   Assert.Equal({"山田", "3", "11"}, {DataT(1, 1), DataT(1, 2), DataT(1, 3)})
+                   Assert.Equal("鈴木", DataT(2, 1))
+                   Assert.Equal({"1A", "3", "1"}, {DataC(1, 1), DataC(1, 2), DataC(1, 3)})
+                   Assert.Equal({"理科室", "02" & "11" & "01"}, {DataF(1, 1), DataF(1, 2)})
+                   Assert.Equal({"1AB", "1A", "1B"}, {DataR(1, 1), DataR(1, 2), DataR(1, 3)})
+                   Assert.Equal({"選A", "実験", "国語", "数学"}, {DataB(1), DataH(1), DataL(1, 1), DataL(1, 2)})
+                   Assert.Equal({1, 1, 1, 1}, {DNB, DNR, DNH, DNL})
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+End Class
