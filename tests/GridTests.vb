@@ -94,6 +94,8 @@ Public Class GridTests
     ''' <summary>A new data file with teachers, classes, subjects and three lessons.</summary>
     Private Shared Function NewData() As FormData
         UI.Reset()
+        ' The sheets write pending edits back when they close, so they are read first.
+        GetDataAll()
         ClearTT1()
         UnitGN = 0 : UnitS = 0 : UnitG = 0
         Sheet(FormNoT, UI.Main.mnuDataT, "山田,3", "鈴木,2")
@@ -143,6 +145,161 @@ Public Class GridTests
                    Assert.Equal({"1AB", "1A", "1B"}, {DataR(1, 1), DataR(1, 2), DataR(1, 3)})
                    Assert.Equal({"選A", "実験", "国語", "数学"}, {DataB(1), DataH(1), DataL(1, 1), DataL(1, 2)})
                    Assert.Equal({1, 1, 1, 1}, {DNB, DNR, DNH, DNL})
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub LessonSheet_AuxEditorSetsTheDirection()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   DropDialogs()
+                   ' 指定 of a 2-period lesson: consecutive.
+                   UI.OnDialog(Of FormEditAux)(Sub(F)
+                                                   F.optCont.Checked = True
+                                                   F.btnOK.PerformClick()
+                                               End Sub)
+                   Put(A, 1, 8, "")
+                   ' A row without 時数 opens no editor.
+                   Put(A, 4, 8, "")
+                   GetDataAll()
+                   Assert.Equal("*", DataA(1, 8))
+                   Assert.Equal(3, DNA)
+                   Assert.Empty(UI.Unexpected)
+                   DropDialogs()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditMenu_CellCommandsWithUndoAndRedo()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   ' Copy two rows, paste on one cell: the block takes the clipboard's size.
+                   Cells(A, 1, 1, 2, 4)
+                   Edit(UI.Main.mnuCopy)
+                   Assert.Equal("山田" & vbTab & "国語" & vbTab & "1A" & vbTab & "2" & vbCrLf & "鈴木" & vbTab & "数学" & vbTab & "1B" & vbTab & "2" & vbCrLf, My.Computer.Clipboard.GetText())
+                   Cells(A, 5, 1, 5, 1)
+                   Edit(UI.Main.mnuPaste)
+                   Assert.Equal("山田,国語,1A,2/鈴木,数学,1B,2/", Grid(A, 5, 6))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal(",,,/,,,/", Grid(A, 5, 6))
+                   Edit(UI.Main.mnuRedo)
+                   Assert.Equal("山田,国語,1A,2/鈴木,数学,1B,2/", Grid(A, 5, 6))
+                   ' 下へ複写 repeats the first selected row.
+                   Cells(A, 5, 1, 7, 2)
+                   Edit(UI.Main.mnuDuplicate)
+                   Assert.Equal("山田,国語,1A,2/山田,国語,1B,2/山田,国語,,/", Grid(A, 5, 7))
+                   ' 削除 clears; 切り取り clears and puts the block on the clipboard.
+                   Cells(A, 7, 1, 7, 2)
+                   Edit(UI.Main.mnuDelete)
+                   Cells(A, 6, 3, 6, 4)
+                   Edit(UI.Main.mnuCut)
+                   Assert.Equal("山田,国語,1A,2/山田,国語,,/,,,/", Grid(A, 5, 7))
+                   Assert.Equal("1B" & vbTab & "2" & vbCrLf, My.Computer.Clipboard.GetText())
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal("山田,国語,1B,2/", Grid(A, 6, 6))
+                   ' 追加コピー: the narrower block gets empty columns.
+                   Cells(A, 1, 1, 1, 3)
+                   Edit(UI.Main.mnuAppend)
+                   Assert.Equal("1B" & vbTab & "2" & vbTab & vbCrLf & "山田" & vbTab & "国語" & vbTab & "1A" & vbCrLf, My.Computer.Clipboard.GetText())
+                   Assert.Equal("山田,国語,1A,2/鈴木,数学,1B,2/山田,数学,1B,1/", Grid(A, 1, 3))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub EditMenu_RowCommandsNeedWholeRows()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   ' Part of a row: no line commands.
+                   Cells(A, 1, 1, 1, 3)
+                   Assert.False(Enabled(UI.Main.mnuLineCut))
+                   Assert.True(Enabled(UI.Main.mnuCut))
+                   ' 行切取削除: the rows below move up, the row goes to the clipboard.
+                   WholeRows(A, 1, 1)
+                   Assert.True(Enabled(UI.Main.mnuLineCut))
+                   Edit(UI.Main.mnuLineCut)
+                   Assert.Equal("鈴木,数学,1B,2/山田,数学,1B,1/,,,/", Grid(A, 1, 3))
+                   ' 行挿入貼付 on one row inserts as many rows as the clipboard holds.
+                   WholeRows(A, 2, 2)
+                   Edit(UI.Main.mnuLinePaste)
+                   Assert.Equal("鈴木,数学,1B,2/山田,国語,1A,2/山田,数学,1B,1/", Grid(A, 1, 3))
+                   ' 行挿入 and 行削除, then undo of the delete.
+                   WholeRows(A, 1, 2)
+                   Edit(UI.Main.mnuLineInsert)
+                   Assert.Equal(",,,/,,,/鈴木,数学,1B,2/", Grid(A, 1, 3))
+                   Edit(UI.Main.mnuLineDelete)
+                   Assert.Equal("鈴木,数学,1B,2/山田,国語,1A,2/山田,数学,1B,1/", Grid(A, 1, 3))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal(",,,/,,,/鈴木,数学,1B,2/", Grid(A, 1, 3))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal("鈴木,数学,1B,2/山田,国語,1A,2/", Grid(A, 1, 2))
+                   ' 行順次挿入 takes the clipboard's lines one selection at a time; the last empties it.
+                   Cells(A, 2, 1, 3, 4)
+                   Edit(UI.Main.mnuCopy)
+                   WholeRows(A, 1, 1)
+                   Edit(UI.Main.mnuLineOrder)
+                   Assert.Equal("山田" & vbTab & "数学" & vbTab & "1B" & vbTab & "1" & vbCrLf, My.Computer.Clipboard.GetText())
+                   WholeRows(A, 3, 3)
+                   Edit(UI.Main.mnuLineOrder)
+                   Assert.False(My.Computer.Clipboard.ContainsText())
+                   Assert.Equal("山田,国語,1A,2/鈴木,数学,1B,2/山田,数学,1B,1/山田,国語,1A,2/山田,数学,1B,1/", Grid(A, 1, 5))
+                   Assert.False(Enabled(UI.Main.mnuPaste))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ContextMenu_RightClickAndPasteIntoAnotherSheet()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Dim T As FormData = Sheet(FormNoT, UI.Main.mnuDataT)
+                   Dim D As DataGridView = T.DataGridView1
+                   ' A right click on a selected cell keeps the selection; elsewhere it moves the cell.
+                   Cells(T, 1, 1, 2, 2)
+                   Dim P As Drawing.Point = Center(D, 2, 2)
+                   Handler(T, "DataGridView1_MouseDown", D, New MouseEventArgs(MouseButtons.Right, 1, P.X, P.Y, 0))
+                   Assert.True(T.pumCopy.Enabled)
+                   T.pumCopy.PerformClick()
+                   T.ContextMenuStrip1.Close()
+                   Assert.Equal("山田" & vbTab & "3" & vbCrLf & "鈴木" & vbTab & "2" & vbCrLf, My.Computer.Clipboard.GetText())
+                   P = Center(D, 3, 1)
+                   Handler(T, "DataGridView1_MouseDown", D, New MouseEventArgs(MouseButtons.Right, 1, P.X, P.Y, 0))
+                   T.ContextMenuStrip1.Close()
+                   Dim R1, C1, R2, C2 As Integer
+                   GetSelectCells(D, R1, C1, R2, C2)
+                   Assert.Equal({3, 1, 3, 1}, {R1, C1, R2, C2})
+                   ' Off the cells (column header): no menu, OkF False.
+                   OkF = True
+                   Handler(T, "DataGridView1_MouseDown", D, New MouseEventArgs(MouseButtons.Right, 1, P.X, 2, 0))
+                   Assert.False(OkF)
+                   ' Paste into コマデータ through the clipboard.
+                   Sheet(FormNoA, UI.Main.mnuDataA)
+                   Cells(A, 4, 1, 4, 1)
+                   Edit(UI.Main.mnuPaste)
+                   Assert.Equal("山田,3,,/鈴木,2,,/", Grid(A, 4, 5))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Paste_FillsTheSelectionOnly_MissingTextBecomesEmpty()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   ' A 2 x 3 block on a 3 x 2 selection: repeated down, cut at the selection.
+                   My.Computer.Clipboard.SetText("a" & vbTab & "b" & vbTab & "c" & vbCrLf & "d" & vbTab & "e" & vbTab & "f" & vbCrLf)
+                   Cells(A, 5, 1, 7, 2)
+                   Edit(UI.Main.mnuPaste)
+                   Assert.Equal(",,,/a,b,,/d,e,,/a,b,,/,,,/", Grid(A, 4, 8))
+                   ' Ragged text without the last line end, on one cell: 2 x 2, the missing cell empty.
+                   My.Computer.Clipboard.SetText("x" & vbTab & "y" & vbCrLf & "z")
+                   Cells(A, 5, 2, 5, 2)
+                   Edit(UI.Main.mnuPaste)
+                   Assert.Equal("a,x,y,/d,z,,/", Grid(A, 5, 6))
+                   ' One cell near the last column: cut at JN.
+                   Cells(A, 5, 8, 5, 8)
+                   Edit(UI.Main.mnuPaste)
+                   Assert.Equal("x" & vbCrLf & "z" & vbCrLf, GetBlockData(A.DataGridView1, 5, 8, 6, 8))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal(vbCrLf & vbCrLf, GetBlockData(A.DataGridView1, 5, 8, 6, 8))
                    Assert.Empty(UI.Unexpected)
                End Sub)
     End Sub
