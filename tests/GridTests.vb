@@ -49,6 +49,14 @@ Public Class GridTests
         Forms.FormReplace = Nothing : Forms.FormSelectLabel = Nothing
     End Sub
 
+    ''' <summary>
+    ''' Runs the steps in a dialog from its own message loop, so the message boxes they open are
+    ''' answered (UI answers from a timer, which does not fire while its own answer runs).
+    ''' </summary>
+    Private Shared Sub Later(ByVal F As Form, ByVal Steps As Action)
+        F.BeginInvoke(Steps)
+    End Sub
+
     ''' <summary>Double-clicks cell (R, C) of the sheet, types S into its editor and commits it.</summary>
     Private Shared Sub Put(ByVal F As FormData, ByVal R As Integer, ByVal C As Integer, ByVal S As String)
         F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R - 1).Cells(C - 1)
@@ -300,6 +308,95 @@ Public Class GridTests
                    Assert.Equal("x" & vbCrLf & "z" & vbCrLf, GetBlockData(A.DataGridView1, 5, 8, 6, 8))
                    Edit(UI.Main.mnuUndo)
                    Assert.Equal(vbCrLf & vbCrLf, GetBlockData(A.DataGridView1, 5, 8, 6, 8))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub FindAndReplace_AcrossSheets()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Dim T As FormData = Sheet(FormNoT, UI.Main.mnuDataT)
+                   Cells(T, 1, 1, 1, 1)
+                   DropDialogs()
+                   ' 検索: the teacher sheet first, then the lessons, then the end.
+                   Dim Hits As New List(Of String)
+                   UI.OnDialog(Of FormReplace)(Sub(F) Later(F, Sub()
+                                                                   F.DataGridView1.Rows(0).Cells(0).Value = "鈴木"
+                                                                   For I As Integer = 1 To 3
+                                                                       F.btnNext.PerformClick()
+                                                                       Hits.Add(CurrentFormNo & ":" & FormDataA(CurrentFormNo).DataGridView1.CurrentCellAddress.ToString)
+                                                                   Next
+                                                                   F.btnCancel.PerformClick()
+                                                               End Sub))
+                   UI.Reply(DialogResult.OK)
+                   Edit(UI.Main.mnuFind)
+                   Assert.Equal({"1:{X=0,Y=1}", "7:{X=0,Y=1}", "1:{X=0,Y=0}"}, Hits)
+                   Assert.Equal({"検索が終了しました。"}, UI.Messages)
+                   ' 置換 all: the teacher and every lesson of his; one undo puts them all back.
+                   DropDialogs()
+                   Sheet(FormNoT, UI.Main.mnuDataT)
+                   Cells(T, 1, 1, 1, 1)
+                   UI.OnDialog(Of FormReplace)(Sub(F) Later(F, Sub()
+                                                                   F.DataGridView1.Rows(0).Cells(0).Value = "山田"
+                                                                   F.DataGridView1.Rows(1).Cells(0).Value = "田中"
+                                                                   F.btnAll.PerformClick()
+                                                                   F.btnCancel.PerformClick()
+                                                               End Sub))
+                   UI.Reply(DialogResult.OK)
+                   Edit(UI.Main.mnuReplace)
+                   Assert.Equal("3個のデータを置換しました。", UI.Messages(1))
+                   Assert.Equal({"田中", "田中", "鈴木", "田中"}, {DataT(1, 1), DataA(1, 1), DataA(2, 1), DataA(3, 1)})
+                   Assert.Equal("田中,国語,1A,2/", Grid(A, 1, 1))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal("山田,3,,/", Grid(T, 1, 1))
+                   Assert.Equal("山田,国語,1A,2/鈴木,数学,1B,2/山田,数学,1B,1/", Grid(A, 1, 3))
+                   Assert.Empty(UI.Unexpected)
+                   DropDialogs()
+               End Sub)
+    End Sub
+
+    ''' <summary>Types into FormInputKoma's teacher/subject grid through its own editor.</summary>
+    Private Shared Sub PutK(ByVal F As FormInputKoma, ByVal R As Integer, ByVal C As Integer, ByVal S As String)
+        F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R - 1).Cells(C - 1)
+        Handler(F, "DataGridView1_CellDoubleClick", F.DataGridView1, New DataGridViewCellEventArgs(C - 1, R - 1))
+        For Each Ctl As Control In F.grpData.Controls
+            If Ctl.Visible AndAlso TypeOf Ctl Is ComboBox AndAlso Ctl.Top > F.DataGridView1.Top Then Ctl.Text = S
+        Next
+        Handler(F, "GetText")
+    End Sub
+
+    <Fact>
+    Public Sub InputKoma_AddsLessonRows()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Sheet(FormNoB, UI.Main.mnuDataB, "選A")
+                   Click(UI.Main.MenuData, UI.Main.mnuDataAssist)
+                   Dim K As FormInputKoma = Forms.FormInputKoma
+                   K.cmbT.Text = "鈴木" : K.cmbS.Text = "国語" : K.cmbC.Text = "1A" : K.cmbNK.Text = "3"
+                   Handler(K, "ComboNK_Leave", K.cmbNK, EventArgs.Empty)
+                   K.chkCont.Checked = True
+                   K.btnMake.PerformClick()
+                   Assert.Equal("鈴木,国語,1A,3,,,,*/", Grid(A, 4, 4, 8))
+                   ' A missing teacher is listed; No adds nothing.
+                   K.cmbT.Text = ""
+                   UI.Reply(DialogResult.No)
+                   K.btnMake.PerformClick()
+                   Assert.StartsWith("次の1個のデータが入力されていません。", UI.Messages(0))
+                   Assert.Equal(",,,,,,,/", Grid(A, 5, 5, 8))
+                   ' Two teachers: one row each, the first carries the elective class and subject.
+                   K.chkCont.Checked = False : K.cmbNT.Text = "2" : K.cmbNK.Text = "1" : K.cmbR.Text = "1B" : K.cmbB.Text = "選A"
+                   Handler(K, "ComboNK_Leave", K.cmbNK, EventArgs.Empty)
+                   PutK(K, 1, 1, "山田") : PutK(K, 1, 2, "国語") : PutK(K, 2, 1, "鈴木") : PutK(K, 2, 2, "数学")
+                   ' Its own cut and paste keep rows and columns apart.
+                   SetSelectCells(K.DataGridView1, 2, 1, 2, 2)
+                   K.pumCut.PerformClick()
+                   Assert.Equal("山田,国語/,/", GetBlockData(K.DataGridView1, 1, 1, 2, 2).Replace(vbTab, ",").Replace(vbCrLf, "/"))
+                   K.DataGridView1.CurrentCell = K.DataGridView1.Rows(1).Cells(0)
+                   SetSelectCells(K.DataGridView1, 2, 1, 2, 1)
+                   K.pumPaste.PerformClick()
+                   K.btnMake.PerformClick()
+                   Assert.Equal("山田,国語,1B,1,選A,,,/鈴木,数学,,,,,,/", Grid(A, 5, 6, 8))
+                   Assert.Equal(1, UI.Messages.Count)
                    Assert.Empty(UI.Unexpected)
                End Sub)
     End Sub
