@@ -77,13 +77,16 @@ Friend Class FormHours
 #End Region
 
 #Region "フォーム 終了"
-    Private Sub FormHours_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        SaveForm(Me, Nothing)
-        SaveForm(Me, Me.Name)
-
+    ' The widths are saved while closing: an MDI child's grid has no columns left by FormClosed
+    ' under Mono.
+    Private Sub FormHours_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '列幅を保存
         SetKeyInt(Me.Name, "ColWidth0", DataGridView1.RowHeadersWidth)
         SetKeyInt(Me.Name, "ColWidth1", DataGridView1.Columns(0).Width)
+    End Sub
+    Private Sub FormHours_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        SaveForm(Me, Nothing)
+        SaveForm(Me, Me.Name)
 
         LoadF = False
     End Sub

@@ -73,14 +73,18 @@ Public Class GridTests
         Dim F As FormData = FormDataA(No)
         Application.DoEvents()
         Assert.Same(F, UI.Main.ActiveMdiChild)
+        Type(F, Lines)
+        Return F
+    End Function
+
+    Private Shared Sub Type(ByVal F As FormData, ByVal ParamArray Lines() As String)
         For I As Integer = 0 To Lines.Length - 1
             Dim Cells() As String = Lines(I).Split(","c)
             For J As Integer = 0 To Cells.Length - 1
                 If Cells(J) <> "" Then Put(F, I + 1, J + 1, Cells(J))
             Next
         Next
-        Return F
-    End Function
+    End Sub
 
     Private Shared Function Grid(ByVal F As FormData, ByVal R1 As Integer, ByVal R2 As Integer, Optional ByVal C2 As Integer = 4) As String
         Return GetBlockData(F.DataGridView1, R1, 1, R2, C2).Replace(vbTab, ",").Replace(vbCrLf, "/")
@@ -397,6 +401,124 @@ Public Class GridTests
                    K.btnMake.PerformClick()
                    Assert.Equal("山田,国語,1B,1,選A,,,/鈴木,数学,,,,,,/", Grid(A, 5, 6, 8))
                    Assert.Equal(1, UI.Messages.Count)
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+    <Fact>
+    Public Sub SingleLessons_GradesHoursAndAutoMake()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataGrade)
+                   Dim Y As FormData = FormDataA(FormNoY)
+                   Put(Y, 1, 1, "1")
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataUnit)
+                   Dim G As FormData = FormDataA(FormNoG)
+                   Assert.Equal({"国語", "数学", "1"}, {CStr(G.DataGridView1.Rows(0).HeaderCell.Value), CStr(G.DataGridView1.Rows(1).HeaderCell.Value), CStr(G.DataGridView1.Columns(0).HeaderCell.Value)})
+                   Put(G, 1, 1, "3")
+                   ' An empty count makes nothing.
+                   Cells(G, 2, 1, 2, 1)
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
+                   Assert.Equal("", String.Join("|", UI.Messages))
+                   ' 国語 3 periods for grade 1: one lesson for each class of the grade.
+                   Cells(G, 1, 1, 2, 1)
+                   UI.Reply(DialogResult.OK)
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
+                   Assert.Equal({"コマデータに2個のデータを追加しました。"}, UI.Messages)
+                   Assert.Equal(",国語,1A,3/,国語,1B,3/", Grid(A, 4, 5))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal(",,,/", Grid(A, 4, 4))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub KomaSort_SixOrders()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Type(A, "鈴木,数学,1B,2", "山田,数学,1A,1", "鈴木,国語,1A,1", "山田,国語,1B,2")
+                   Dim Order = Function(Item As ToolStripMenuItem) As String
+                                   Click(UI.Main.MenuData, UI.Main.mnuKomaSort, Item)
+                                   Return Grid(A, 1, 4, 3)
+                               End Function
+                   ' 割付順: more periods first, then the later class.
+                   Assert.Equal("鈴木,数学,1B/山田,国語,1B/山田,数学,1A/鈴木,国語,1A/", Order(UI.Main.mnuOrderM))
+                   Assert.Equal("山田,国語,1B/山田,数学,1A/鈴木,国語,1A/鈴木,数学,1B/", Order(UI.Main.mnuOrderTSC))
+                   Assert.Equal("鈴木,国語,1A/山田,数学,1A/山田,国語,1B/鈴木,数学,1B/", Order(UI.Main.mnuOrderCS))
+                   Assert.Equal("鈴木,国語,1A/山田,国語,1B/山田,数学,1A/鈴木,数学,1B/", Order(UI.Main.mnuOrderSC))
+                   ' 特定教師 / 特定クラス: the chosen ones first.
+                   DropDialogs()
+                   UI.OnDialog(Of FormSelectLabel)(Sub(F)
+                                                       F.List1.SetSelected(0, False)
+                                                       F.List1.SetSelected(1, True)
+                                                       F.btnOK.PerformClick()
+                                                   End Sub)
+                   Assert.Equal("鈴木,国語,1A/鈴木,数学,1B/山田,国語,1B/山田,数学,1A/", Order(UI.Main.mnuOrderT1))
+                   DropDialogs()
+                   UI.OnDialog(Of FormSelectLabel)(Sub(F)
+                                                       F.List1.SetSelected(0, False)
+                                                       F.List1.SetSelected(1, True)
+                                                       F.btnOK.PerformClick()
+                                                   End Sub)
+                   Assert.Equal("山田,国語,1B/鈴木,数学,1B/鈴木,国語,1A/山田,数学,1A/", Order(UI.Main.mnuOrderC1))
+                   ' A cancelled choice leaves the order.
+                   DropDialogs()
+                   UI.OnDialog(Of FormSelectLabel)(Sub(F) F.btnCancel.PerformClick())
+                   Assert.Equal("山田,国語,1B/鈴木,数学,1B/鈴木,国語,1A/山田,数学,1A/", Order(UI.Main.mnuOrderT1))
+                   ' One undo returns the order before the last sort.
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal("鈴木,国語,1A/鈴木,数学,1B/山田,国語,1B/山田,数学,1A/", Grid(A, 1, 4, 3))
+                   Assert.Empty(UI.Unexpected)
+                   DropDialogs()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LabelCleanup_AddDeleteAndSortRooms()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Put(A, 1, 6, "理科室") : Put(A, 2, 6, "音楽室")
+                   Dim F As FormData = Sheet(FormNoF, UI.Main.mnuDataF)
+                   Dim Arrange = Sub(Item As ToolStripMenuItem) Click(UI.Main.MenuData, UI.Main.mnuLabelArrange, Item)
+                   UI.Reply(DialogResult.OK) : Arrange(UI.Main.mnuAutoAppend)
+                   UI.Reply(DialogResult.OK) : Arrange(UI.Main.mnuAutoAppend)
+                   Assert.Equal({"2個のデータを追加しました。", "追加するデータはありませんでした。"}, UI.Messages)
+                   Assert.Equal("理科室/音楽室/", Grid(F, 1, 2, 1))
+                   Put(F, 3, 1, "化学室")
+                   Sheet(FormNoA, UI.Main.mnuDataA)
+                   Put(A, 2, 6, "") : Put(A, 3, 6, "化学室")
+                   Sheet(FormNoF, UI.Main.mnuDataF)
+                   UI.Reply(DialogResult.OK) : Arrange(UI.Main.mnuAutoDelete)
+                   Assert.Equal("1個のデータを削除しました。", UI.Messages(2))
+                   Assert.Equal("理科室/化学室//", Grid(F, 1, 3, 1))
+                   Arrange(UI.Main.mnuLabelSort)
+                   Assert.Equal("化学室/理科室/", Grid(F, 1, 2, 1))
+                   Edit(UI.Main.mnuUndo)
+                   Assert.Equal("理科室/化学室/", Grid(F, 1, 2, 1))
+                   Assert.Empty(UI.Unexpected)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SureHours_ListsTheDifferences()
+        UI.Run(Sub()
+                   Dim A As FormData = NewData()
+                   Click(UI.Main.MenuData, UI.Main.mnuSureHour)
+                   Dim H As FormHours = Forms.FormHours
+                   Assert.True(H.LoadF)
+                   Assert.Equal("1A -1/1B +1/", String.Concat(From R As DataGridViewRow In H.DataGridView1.Rows Select R.HeaderCell.Value & " " & R.Cells(0).Value & "/"))
+                   ' Corrected hours: one message, no list.
+                   Sheet(FormNoC, UI.Main.mnuDataC, ",2", ",3")
+                   UI.Reply(DialogResult.OK)
+                   Click(UI.Main.MenuData, UI.Main.mnuSureHour)
+                   Assert.Equal({"教師時数、クラス時数ともすべて一致しました。"}, UI.Messages)
+                   Assert.False(H.LoadF)
+                   ' An unknown class is an error, listed in FormDataError.
+                   Sheet(FormNoA, UI.Main.mnuDataA, ",,1C")
+                   UI.Reply(DialogResult.OK)
+                   Click(UI.Main.MenuData, UI.Main.mnuSureHour)
+                   Assert.Equal("データに1個の誤りがありました。", UI.Messages(1))
+                   Assert.True(Forms.FormDataError.Visible)
+                   Forms.FormDataError.Close()
                    Assert.Empty(UI.Unexpected)
                End Sub)
     End Sub
