@@ -251,7 +251,7 @@ Friend Class FormParaSub
             If FormNo > 2 Then .DropDownStyle = ComboBoxStyle.DropDownList Else .DropDownStyle = ComboBoxStyle.DropDown
             Dim R As Rectangle = DataGridView1.GetCellDisplayRectangle(JP - 1, IP - 1, False)
             .SetBounds(DataGridView1.Left + R.Left, DataGridView1.Top + R.Top, R.Width + 16, R.Height)
-            .SelectedIndex = .Items.IndexOf(CStr(DataGridView1.CurrentCell.Value))
+            .SelectedIndex = .Items.IndexOf("" & DataGridView1.CurrentCell.Value)
             .Visible = True
             .Select()
             If KeyA = 0 Or FormNo > 2 Then
