@@ -4,10 +4,19 @@
 ''' (FormDesignKoma), the sub-editors of 割付条件 (FormParaSub) and 時限移動 (FormAssignJigen).
 ''' </summary>
 Public Class DialogTests
+    Implements IDisposable
+
     ' 山田 teaches 9 lessons, more than one a day on a 6-day week.
     Private Shared ReadOnly Lessons()() As String = {
         ({"山田", "国語", "1A", "4"}), ({"山田", "国語", "1B", "3"}), ({"佐藤", "数学", "1A", "3"}),
         ({"佐藤", "数学", "1B", "3", "", "理科室"}), ({"山田", "古典", "1A", "2"})}
+
+    ''' <summary>Leaves a fresh program in data mode to the tests that follow.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UI.Run(Sub() WriteF = False)
+        UI.Restart()
+        UI.Reset()
+    End Sub
 
     Private Shared Sub Fill(ByVal No As Integer, ByVal Rows()() As String)
         FormEditShow(No)
@@ -77,21 +86,22 @@ Public Class DialogTests
     ''' is up; the test then fills it in. Dialogs that open further modal windows are driven so.
     ''' </summary>
     Private Shared Sub OpenModal(Of T As Form)(ByVal Item As Func(Of Object))
+        Dim Up As Boolean
         Fresh(Of T)()
-        UI.OnDialog(Of T)(Sub(F)
-                          End Sub)
+        UI.OnDialog(Of T)(Sub(F) Up = True)
         UI.Run(Sub()
                    Dim X As Object = Item()
                    UI.Main.BeginInvoke(New Action(Sub() X.PerformClick()))
                End Sub)
-        Until(Function() Open(Of T)() IsNot Nothing)
+        ' Up once UI has taken the dialog, so no later answer goes to it.
+        Until(Function() Up)
     End Sub
 
     ''' <summary>Waits until the condition holds on the UI thread, e.g. until a dialog's caller has gone on.</summary>
     Private Shared Sub Until(ByVal Cond As Func(Of Boolean))
         Dim Limit As Date = Now.AddSeconds(60)
         Do Until UI.Get(Cond)
-            If Now > Limit Then Throw New TimeoutException("waited in vain")
+            If Now > Limit Then Throw New TimeoutException("waited in vain; messages: " & String.Join(" | ", UI.Messages) & "; unexpected: " & String.Join(" | ", UI.Unexpected))
             Threading.Thread.Sleep(50)
         Loop
     End Sub
@@ -257,10 +267,10 @@ Public Class DialogTests
     Public Sub TeacherHoursFromTheSubEditorRuleTheNextAssignment()
         ToMain(False)
         OpenModal(Of FormAssignPause)(Function() UI.Main.mnuTryNew)
-        UI.OnDialog(Of FormPara)(Sub(F)
-                                 End Sub)
+        Dim Up As Boolean
+        UI.OnDialog(Of FormPara)(Sub(F) Up = True)
         UI.Run(Sub() Open(Of FormAssignPause)().btnOK.PerformClick())
-        Until(Function() Open(Of FormPara)() IsNot Nothing)
+        Until(Function() Up)
         Dim P As FormPara = UI.Get(Function() Open(Of FormPara)())
         ' 山田 may teach one lesson a day.
         OpenModal(Of FormParaSub)(Function() P.btnParaT)
