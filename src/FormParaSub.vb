@@ -4,7 +4,9 @@ Option Explicit On
 ''' <summary>
 ''' The four sub-editors of 割付条件 (FormPara.4.vb): FormNo 1 教師別時数 TPara(T, 0..2), 2 同一科目・
 ''' 同一教科 DataS(I, 2..3), 3 連続禁止科目 LName(I, 0..1) and NL, 4 分類条件 BunruiP(F). OK writes only
-''' when a value changed and then sets ChangeF; the caller rebuilds what depends on them.
+''' when a value changed and then sets ChangeF; the caller rebuilds what depends on them. The data
+''' sheet columns the values come from (DataT 4..6, DataL, DataF 4) are kept the same, as
+''' FormCleanUp keeps them, so データ入力へ戻る shows the edits.
 ''' </summary>
 Friend Class FormParaSub
     Inherits System.Windows.Forms.Form
