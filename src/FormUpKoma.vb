@@ -3,7 +3,7 @@ Option Explicit On
 ''' <summary>
 ''' 未代入コマ: row R shows the unplaced lesson UpKoma(R). A right click opens FormMain's pop-up menu
 ''' with 自動代入, コマ修正, コマ複製 and コマ廃棄 for the selected rows (PA to PB) and the jumps for the
-''' lesson of the current row.
+''' lesson under the mouse.
 ''' </summary>
 Friend Class FormUpKoma
 
@@ -58,13 +58,19 @@ Friend Class FormUpKoma
         End If
     End Sub
 
-    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormUpKoma_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim K As Integer
+        ' Kept while closing, as FormData does: when the main window closes, Mono has disposed the
+        ' grid before FormClosed. A window never shown (ClearTT3 closes them all) has nothing to keep.
+        If Not LoadF Then Exit Sub
         SaveForm(Me, Nothing)
         SetKeyInt(Me.Name, "ColWidth0", DataGridView1.RowHeadersWidth)
         For K = 1 To 5
             SetKeyInt(Me.Name, "ColWidth" & K, DataGridView1.Columns(K - 1).Width)
         Next
+    End Sub
+
+    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         LoadF = False
     End Sub
 
@@ -116,7 +122,7 @@ Friend Class FormUpKoma
             .pumTableT.Enabled = True
             .pumTableC.Enabled = True
             .pumKomaData.Enabled = True
-            .SetMenuTC(UpKoma(DataGridView1.CurrentRow.Index + 1))
+            .SetMenuTC(UpKoma(DataGridView1.HitTest(e.X, e.Y).RowIndex + 1))
             .ContextMenuStripM.Show(DataGridView1, e.Location)
         End With
     End Sub
