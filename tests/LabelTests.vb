@@ -4,19 +4,28 @@
 ''' the jobs of 未代入コマ with コマデータ.
 ''' </summary>
 Public Class LabelTests
+    Implements IDisposable
 
     ''' <summary>
-    ''' From a new start (leaving the last timetable unsaved), three teachers, two classes, a room
-    ''' and six lessons (16 periods) through 時間割作成へ and 新規割付, as a user answers the questions.
+    ''' Quits without saving and starts again, as the tests after these expect to find the program.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Fresh()
+    End Sub
+
+    Private Shared Sub Fresh()
+        UI.Reset()
+        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
+        UI.Restart()
+        UI.Reset()
+    End Sub
+
+    ''' <summary>
+    ''' From a fresh start, three teachers, two classes, a room and six lessons (16 periods) through
+    ''' 時間割作成へ and 新規割付, as a user answers the questions.
     ''' </summary>
     Private Shared Sub Make()
-        ' Started without the check for a newer version, whose question would come at any time.
-        Dim NoVerUp As Action = Sub() SaveSetting(ProjectSubFolder, "VerUp", "StartVerUpF", "False")
-        UI.Reset()
-        If UI.Main Is Nothing Then NoVerUp() : UI.Start()
-        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
-        UI.Restart(NoVerUp)
-        UI.Reset()
+        Fresh()
         ' WriteF is the module's and outlives the closed window, so the data entry may ask to save.
         If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
         UI.Run(Sub()
@@ -62,7 +71,7 @@ Public Class LabelTests
         UI.OnDialog(Of T)(Sub(F)
                               Act(F)
                               Dim Seen = GetType(UI).GetField("Seen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-                              CType(Seen.GetValue(Nothing), System.Collections.Generic.HashSet(Of Form)).Remove(F)
+                              If Seen IsNot Nothing Then CType(Seen.GetValue(Nothing), System.Collections.Generic.HashSet(Of Form)).Remove(F)
                           End Sub)
     End Sub
 
