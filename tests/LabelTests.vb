@@ -10,14 +10,7 @@ Public Class LabelTests
     ''' Quits without saving and starts again, as the tests after these expect to find the program.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Fresh()
-    End Sub
-
-    Private Shared Sub Fresh()
-        UI.Reset()
-        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
-        UI.Restart()
-        UI.Reset()
+        UI.Fresh()
     End Sub
 
     ''' <summary>
@@ -25,9 +18,7 @@ Public Class LabelTests
     ''' 時間割作成へ and 新規割付, as a user answers the questions.
     ''' </summary>
     Private Shared Sub Make()
-        Fresh()
-        ' WriteF is the module's and outlives the closed window, so the data entry may ask to save.
-        If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
+        UI.Fresh()
         UI.Run(Sub()
                    For i = 1 To 10
                        For j = 1 To 8 : DataA(i, j) = "" : Next
@@ -51,8 +42,8 @@ Public Class LabelTests
                End Sub)
         UI.Reply(DialogResult.Yes)      ' コマデータの並べ替え
         UI.Reply(DialogResult.Yes)      ' 新規割付を実行しますか
-        Answer(Of FormAssignPause)(Sub(F) F.btnOK.PerformClick())
-        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormAssignPause)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)       ' 割付率
         UI.Run(Sub() UI.Main.mnuToMain.PerformClick())
         UI.Run(Sub()
@@ -61,18 +52,6 @@ Public Class LabelTests
                    Assert.True(ExistTableF)
                End Sub)
         UI.Reset()
-    End Sub
-
-    ''' <summary>
-    ''' UI.OnDialog for a dialog the program shows again on the same default instance (FormPara,
-    ''' FormSure, ...): UI remembers every window it answered, so this one is forgotten once closed.
-    ''' </summary>
-    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T))
-        UI.OnDialog(Of T)(Sub(F)
-                              Act(F)
-                              Dim Seen = GetType(UI).GetField("Seen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-                              If Seen IsNot Nothing Then CType(Seen.GetValue(Nothing), System.Collections.Generic.HashSet(Of Form)).Remove(F)
-                          End Sub)
     End Sub
 
     ''' <summary>Opens a menu as the user does (its DropDownOpening sets the items) and clicks one item.</summary>
@@ -116,7 +95,7 @@ Public Class LabelTests
 
     ''' <summary>Pulls the free lessons of teacher row 1 out with 一括修正 引き抜き and shows 未代入コマ.</summary>
     Private Shared Sub PullOutFirstTeacher()
-        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(1, 1, 1).Activate()
@@ -163,7 +142,7 @@ Public Class LabelTests
     <Fact>
     Public Sub RenameShowsInTheTablesAndIsUndoneAndRedone()
         Make()
-        Answer(Of Form)(Sub(F)
+        UI.OnDialog(Of Form)(Sub(F)
                                  Box(F).Text = "山本"
                                  F.AcceptButton.PerformClick()
                              End Sub)
@@ -188,11 +167,11 @@ Public Class LabelTests
     <Fact>
     Public Sub RenameRefusesAnEmptyAndADuplicateName()
         Make()
-        Answer(Of Form)(Sub(F)
+        UI.OnDialog(Of Form)(Sub(F)
                                  Box(F).Text = "  "
                                  F.AcceptButton.PerformClick()
                              End Sub)
-        Answer(Of Form)(Sub(F)
+        UI.OnDialog(Of Form)(Sub(F)
                                  Box(F).Text = CName(2)
                                  F.AcceptButton.PerformClick()
                              End Sub)
@@ -287,7 +266,7 @@ Public Class LabelTests
     <Fact>
     Public Sub JustifyAndVerifyRunOverTheRangeChosenInAList()
         Make()
-        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(2, 2, 2)
@@ -297,7 +276,7 @@ Public Class LabelTests
                End Sub)
         ' 適正化 first offers to save a changed timetable.
         If UI.Get(Function() WriteF) Then UI.Reply(DialogResult.No)
-        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    ShowLabel(1, 1, 3)
@@ -312,9 +291,9 @@ Public Class LabelTests
     <Fact>
     Public Sub GroupFixAndReleaseOverTheSelectedTeachers()
         Make()
-        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
-        Answer(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormAssignGroup)(Sub(F) F.btnOK.PerformClick())
         UI.Reply(DialogResult.OK)
         UI.Run(Sub()
                    Dim Fixed = Function(T As Integer)
@@ -337,42 +316,54 @@ Public Class LabelTests
                End Sub)
     End Sub
 
+    ''' <summary>Finds a lesson of the first teacher (D1, H1) and a cell (D2, H2) free for its teacher and class.</summary>
+    Private Shared Sub FindMove(ByRef T As Integer, ByRef D1 As Integer, ByRef H1 As Integer, ByRef D2 As Integer, ByRef H2 As Integer)
+        T = TNo(1) : D1 = 0
+        For D = 1 To NDay
+            For H = 1 To NHour
+                If TTable(T, D, H) > 0 And D1 = 0 Then D1 = D : H1 = H
+            Next
+        Next
+        Dim C As Integer = VBMy.GC(DBC1(GetI(TTable(T, D1, H1))))
+        For D = 1 To NDay
+            For H = 1 To NHour
+                If TTable(T, D, H) = 0 And CTable(C, D, H) = 0 Then D2 = D : H2 = H : Exit Sub
+            Next
+        Next
+    End Sub
+
     <Fact>
-    Public Sub MoveAsksFormSureWhereCancelRestoresAndOkKeepsTheMarks()
+    Public Sub MoveCancelledInFormSureIsPutBack()
         Make()
-        Dim T, D1, H1, D2, H2 As Integer
-        Dim Free As Func(Of Boolean) = Function() TTable(T, D2, H2) = 0 And CTable(VBMy.GC(DBC1(GetI(TTable(T, D1, H1)))), D2, H2) = 0
-        UI.Run(Sub()
-                   T = TNo(1)
-                   For D = 1 To NDay
-                       For H = 1 To NHour
-                           If TTable(T, D, H) > 0 And D1 = 0 Then D1 = D : H1 = H
-                       Next
-                   Next
-                   For D = 1 To NDay
-                       For H = 1 To NHour
-                           D2 = D : H2 = H
-                           If Free() Then Exit For
-                       Next
-                       If Free() Then Exit For
-                   Next
-               End Sub)
-        Dim Before As Integer = UI.Get(Function() TTable(T, D1, H1))
-        Answer(Of FormSure)(Sub(F)
-                                     Assert.Equal(TName(T), F.DataGridView1.Rows(0).Cells(1).Value)
+        UI.OnDialog(Of FormSure)(Sub(F)
+                                     Assert.Equal(TName(TNo(1)), F.DataGridView1.Rows(0).Cells(1).Value)
                                      F.btnCancel.PerformClick()
                                  End Sub)
         UI.Run(Sub()
+                   Dim T, D1, H1, D2, H2 As Integer
+                   FindMove(T, D1, H1, D2, H2)
+                   Dim Before As Integer = TTable(T, D1, H1)
+                   Dim Steps As Integer = DoP
                    MoveT(1, T, D1, H1, D2, H2)
                    Assert.Equal(Before, TTable(T, D1, H1))
                    Assert.Equal(0, TTable(T, D2, H2))
+                   Assert.Equal(Steps, DoP)
+                   Assert.Empty(UI.Unexpected)
                End Sub)
-        Answer(Of FormSure)(Sub(F)
+    End Sub
+
+    <Fact>
+    Public Sub MoveConfirmedInFormSureKeepsItsMarksUntilUndone()
+        Make()
+        UI.OnDialog(Of FormSure)(Sub(F)
                                      SetSelectRows(F.DataGridView1, 1, 1)
                                      F.btnMark3.PerformClick()
                                      F.btnOK.PerformClick()
                                  End Sub)
         UI.Run(Sub()
+                   Dim T, D1, H1, D2, H2 As Integer
+                   FindMove(T, D1, H1, D2, H2)
+                   Dim Before As Integer = TTable(T, D1, H1)
                    ShowLabel(1, 1, 1)
                    MoveT(1, T, D1, H1, D2, H2)
                    Assert.Equal(0, TTable(T, D1, H1))
@@ -445,7 +436,7 @@ Public Class LabelTests
                    UI.Main.pumTableT.DropDownItems(0).PerformClick()
                    Assert.Equal(TName(DAT(I)), UI.Forms.FormModifyT.Combo1.Text)
                End Sub)
-        Answer(Of FormPara)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormPara)(Sub(F) F.btnOK.PerformClick())
         UI.Run(Sub()
                    Dim N As Integer = NUpKoma
                    UI.Forms.FormUpKoma.Activate()
@@ -481,7 +472,7 @@ Public Class LabelTests
     Public Sub RepairGoesToDataAdditionAndBackThroughMakeTimetable()
         Make()
         PullOutFirstTeacher()
-        Answer(Of FormReturnTTA)(Sub(F) F.btnOK.PerformClick())
+        UI.OnDialog(Of FormReturnTTA)(Sub(F) F.btnOK.PerformClick())
         UI.Run(Sub()
                    Dim N As Integer = NUpKoma
                    Dim NA0 As Integer = DNA
