@@ -62,6 +62,8 @@ Friend Module UI
     ''' </summary>
     Public Sub Restart(Optional ByVal Between As Action = Nothing)
         Start()
+        ' Unsaved data asks at the quit; with no answer queued for it, it is not saved.
+        If [Get](Function() WriteF) AndAlso Answers.Count = 0 Then Reply(DialogResult.No)
         Main.BeginInvoke(New Action(AddressOf Main.Close))
         If Not App.Join(60000) Then Main = Nothing : Throw New TimeoutException("the program did not quit")
         Main = Nothing
@@ -74,7 +76,6 @@ Friend Module UI
     Public Sub Fresh()
         Start()
         Reset()
-        If [Get](Function() WriteF) Then Reply(DialogResult.No)
         Restart()
         Reset()
     End Sub

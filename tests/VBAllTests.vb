@@ -5,7 +5,7 @@ Public Class VBAllTests
 
     <Fact>
     Public Sub SettingsSurviveARestartAndDefaultsApplyWithoutTheSettingsFile()
-        UI.Reset()
+        UI.Fresh()
         UI.Run(Sub()
                    LenT = 5
                End Sub)
@@ -23,7 +23,7 @@ Public Class VBAllTests
 
     <Fact>
     Public Sub ADataSheetComesBackInItsPlaceAfterARestart()
-        UI.Reset()
+        UI.Fresh()
         UI.Run(Sub()
                    UI.Main.mnuDataT.PerformClick()
                    With FormDataA(FormNoT)
@@ -45,7 +45,7 @@ Public Class VBAllTests
 
     <Fact>
     Public Sub InputAssistPlacesItsBoxesOverThePlaceholdersAndKeepsNumbersInRange()
-        UI.Reset()
+        UI.Fresh()
         UI.Run(Sub()
                    UI.Main.mnuDataAssist.PerformClick()
                    With UI.Forms.FormInputKoma
@@ -67,7 +67,7 @@ Public Class VBAllTests
 
     <Fact>
     Public Sub TimetableFilesAreAssociatedWithTheProgram()
-        UI.Start()
+        UI.Fresh()
         For Each Ext In {".ttd", ".ttm"}
             Dim ProgID = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Classes\" & Ext).GetValue("")
             Dim Command = CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Classes\" & ProgID & "\shell\open\command").GetValue(""))
