@@ -798,8 +798,9 @@ Module TTE
                 For Row1 = UN To UG
                     ' Each positive count produces one line per matching DataC row: subject name,
                     ' DataC name and the count, separated by tabs. A column with 2 matching rows
-                    ' and a count of 3 gives two lines ending in 3.
-                    K = UnitD(Row1, Col)
+                    ' and a count of 3 gives two lines ending in 3. Only UnitS x UnitG is current:
+                    ' UnitD keeps counts deleted since beyond it.
+                    If Row1 <= UnitS And Col <= UnitG Then K = UnitD(Row1, Col) Else K = 0
                     If K > 0 Then
                         For I = 1 To J
                             WB &= DataS(Row1, 1) & vbTab & DataC(KCL(I), 1) & vbTab & Mid(Str(K), 2) & vbNewLine

@@ -414,17 +414,18 @@ Public Class GridTests
                    Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataUnit)
                    Dim G As FormData = FormDataA(FormNoG)
                    Assert.Equal({"国語", "数学", "1"}, {CStr(G.DataGridView1.Rows(0).HeaderCell.Value), CStr(G.DataGridView1.Rows(1).HeaderCell.Value), CStr(G.DataGridView1.Columns(0).HeaderCell.Value)})
-                   Put(G, 1, 1, "3")
-                   ' An empty count makes nothing.
+                   Put(G, 1, 1, "3") : Put(G, 2, 1, "2")
+                   ' A count deleted again, after the sheet was left once, makes nothing.
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataGrade)
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataUnit)
                    Cells(G, 2, 1, 2, 1)
-                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
-                   Assert.Equal("", String.Join("|", UI.Messages))
+                   Edit(UI.Main.mnuDelete)
                    ' 国語 3 periods for grade 1: one lesson for each class of the grade.
                    Cells(G, 1, 1, 2, 1)
                    UI.Reply(DialogResult.OK)
                    Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
                    Assert.Equal({"コマデータに2個のデータを追加しました。"}, UI.Messages)
-                   Assert.Equal(",国語,1A,3/,国語,1B,3/", Grid(A, 4, 5))
+                   Assert.Equal(",国語,1A,3/,国語,1B,3/,,,/", Grid(A, 4, 6))
                    Edit(UI.Main.mnuUndo)
                    Assert.Equal(",,,/", Grid(A, 4, 4))
                    Assert.Empty(UI.Unexpected)
