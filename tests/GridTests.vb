@@ -57,7 +57,10 @@ Public Class GridTests
         F.BeginInvoke(Steps)
     End Sub
 
-    ''' <summary>Double-clicks cell (R, C) of the sheet, types S into its editor and commits it.</summary>
+    ''' <summary>
+    ''' Double-clicks cell (R, C) of the sheet, types S into its editor and commits it. (Enter and typed
+    ''' keys open the editor only on a Displayed cell, which Mono never reports.)
+    ''' </summary>
     Private Shared Sub Put(ByVal F As FormData, ByVal R As Integer, ByVal C As Integer, ByVal S As String)
         F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R - 1).Cells(C - 1)
         Handler(F, "DataGridView1_CellDoubleClick", F.DataGridView1, New DataGridViewCellEventArgs(C - 1, R - 1))
@@ -91,7 +94,6 @@ Public Class GridTests
     End Function
 
     Private Shared Sub Cells(ByVal F As FormData, ByVal R1 As Integer, ByVal C1 As Integer, ByVal R2 As Integer, ByVal C2 As Integer)
-        F.DataGridView1.SelectionMode = DataGridViewSelectionMode.CellSelect
         F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R1 - 1).Cells(C1 - 1)
         SetSelectCells(F.DataGridView1, R1, C1, R2, C2)
     End Sub
@@ -109,6 +111,7 @@ Public Class GridTests
         ' The sheets write pending edits back when they close, so they are read first.
         GetDataAll()
         ClearTT1()
+        ' No grades yet, as at a fresh start (ClearTT1 leaves the single-lesson tables).
         UnitGN = 0 : UnitS = 0 : UnitG = 0
         Sheet(FormNoT, UI.Main.mnuDataT, "山田,3", "鈴木,2")
         Sheet(FormNoC, UI.Main.mnuDataC, "1A,3,1", "1B,2,1")
