@@ -23,9 +23,7 @@ Public Class LicenceTests
     ' UI.Start returns once FormMain is visible, which under Mono is before its Load has ended;
     ' a call through the UI thread waits for that end.
     Private Shared Sub Begin()
-        UI.Start()
-        UI.Run(Sub() Application.DoEvents())
-        UI.Reset()
+        UI.Fresh()
     End Sub
 
     ' The next dialog is an InputBox: type S and press OK.

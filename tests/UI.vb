@@ -72,11 +72,11 @@ Friend Module UI
         Start()
     End Sub
 
-    ''' <summary>Quits without saving and starts the program afresh, with no data.</summary>
+    ''' <summary>Quits without saving and starts the program afresh, with no data and the default settings.</summary>
     Public Sub Fresh()
         Start()
         Reset()
-        Restart()
+        Restart(Sub() IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat")))
         Reset()
     End Sub
 
