@@ -81,6 +81,7 @@ Friend Class FormHours
     ' under Mono.
     Private Sub FormHours_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '列幅を保存
+        If Not LoadF Then Exit Sub
         SetKeyInt(Me.Name, "ColWidth0", DataGridView1.RowHeadersWidth)
         SetKeyInt(Me.Name, "ColWidth1", DataGridView1.Columns(0).Width)
     End Sub

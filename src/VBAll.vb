@@ -143,7 +143,10 @@ Partial Module VBAll
     '----- フォームの配置 -----
     '行見出し、全列、スクロールバーと枠が入るフォームの幅
     Public Function GetFormWidth(ByVal D As DataGridView) As Integer
-        Dim W As Integer = D.Columns.GetColumnsWidth(DataGridViewElementStates.Visible)
+        Dim W As Integer
+        For Each C As DataGridViewColumn In D.Columns
+            If C.Visible Then W += C.Width
+        Next
         If D.RowHeadersVisible Then W += D.RowHeadersWidth
         Dim F As Form = D.FindForm
         Return W + SystemInformation.VerticalScrollBarWidth + (D.Width - D.ClientSize.Width) + (F.Width - F.ClientSize.Width) + 2

@@ -72,11 +72,14 @@ Friend Module UI
         Start()
     End Sub
 
-    ''' <summary>Quits without saving and starts the program afresh, with no data and the default settings.</summary>
+    ''' <summary>Quits without saving and starts the program afresh, with no data and the default settings and window places.</summary>
     Public Sub Fresh()
         Start()
         Reset()
-        Restart(Sub() IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat")))
+        Restart(Sub()
+                    IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat"))
+                    Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\" & ProjectSubFolder, False)
+                End Sub)
         Reset()
     End Sub
 
