@@ -57,7 +57,10 @@ Public Class GridTests
         F.BeginInvoke(Steps)
     End Sub
 
-    ''' <summary>Double-clicks cell (R, C) of the sheet, types S into its editor and commits it.</summary>
+    ''' <summary>
+    ''' Double-clicks cell (R, C) of the sheet, types S into its editor and commits it. (Enter and typed
+    ''' keys open the editor only on a Displayed cell, which Mono never reports.)
+    ''' </summary>
     Private Shared Sub Put(ByVal F As FormData, ByVal R As Integer, ByVal C As Integer, ByVal S As String)
         F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R - 1).Cells(C - 1)
         Handler(F, "DataGridView1_CellDoubleClick", F.DataGridView1, New DataGridViewCellEventArgs(C - 1, R - 1))
@@ -91,7 +94,6 @@ Public Class GridTests
     End Function
 
     Private Shared Sub Cells(ByVal F As FormData, ByVal R1 As Integer, ByVal C1 As Integer, ByVal R2 As Integer, ByVal C2 As Integer)
-        F.DataGridView1.SelectionMode = DataGridViewSelectionMode.CellSelect
         F.DataGridView1.CurrentCell = F.DataGridView1.Rows(R1 - 1).Cells(C1 - 1)
         SetSelectCells(F.DataGridView1, R1, C1, R2, C2)
     End Sub
@@ -109,6 +111,7 @@ Public Class GridTests
         ' The sheets write pending edits back when they close, so they are read first.
         GetDataAll()
         ClearTT1()
+        ' No grades yet, as at a fresh start (ClearTT1 leaves the single-lesson tables).
         UnitGN = 0 : UnitS = 0 : UnitG = 0
         Sheet(FormNoT, UI.Main.mnuDataT, "山田,3", "鈴木,2")
         Sheet(FormNoC, UI.Main.mnuDataC, "1A,3,1", "1B,2,1")
@@ -414,17 +417,18 @@ Public Class GridTests
                    Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataUnit)
                    Dim G As FormData = FormDataA(FormNoG)
                    Assert.Equal({"国語", "数学", "1"}, {CStr(G.DataGridView1.Rows(0).HeaderCell.Value), CStr(G.DataGridView1.Rows(1).HeaderCell.Value), CStr(G.DataGridView1.Columns(0).HeaderCell.Value)})
-                   Put(G, 1, 1, "3")
-                   ' An empty count makes nothing.
+                   Put(G, 1, 1, "3") : Put(G, 2, 1, "2")
+                   ' A count deleted again, after the sheet was left once, makes nothing.
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataGrade)
+                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataUnit)
                    Cells(G, 2, 1, 2, 1)
-                   Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
-                   Assert.Equal("", String.Join("|", UI.Messages))
+                   Edit(UI.Main.mnuDelete)
                    ' 国語 3 periods for grade 1: one lesson for each class of the grade.
                    Cells(G, 1, 1, 2, 1)
                    UI.Reply(DialogResult.OK)
                    Click(UI.Main.MenuData, UI.Main.mnuDataCollect, UI.Main.mnuDataMake)
                    Assert.Equal({"コマデータに2個のデータを追加しました。"}, UI.Messages)
-                   Assert.Equal(",国語,1A,3/,国語,1B,3/", Grid(A, 4, 5))
+                   Assert.Equal(",国語,1A,3/,国語,1B,3/,,,/", Grid(A, 4, 6))
                    Edit(UI.Main.mnuUndo)
                    Assert.Equal(",,,/", Grid(A, 4, 4))
                    Assert.Empty(UI.Unexpected)

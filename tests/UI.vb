@@ -62,6 +62,8 @@ Friend Module UI
     ''' </summary>
     Public Sub Restart(Optional ByVal Between As Action = Nothing)
         Start()
+        ' Unsaved data asks at the quit; with no answer queued for it, it is not saved.
+        If [Get](Function() WriteF) AndAlso Answers.Count = 0 Then Reply(DialogResult.No)
         Main.BeginInvoke(New Action(AddressOf Main.Close))
         If Not App.Join(60000) Then Main = Nothing : Throw New TimeoutException("the program did not quit")
         Main = Nothing
@@ -70,12 +72,14 @@ Friend Module UI
         Start()
     End Sub
 
-    ''' <summary>Quits without saving and starts the program afresh, with no data.</summary>
+    ''' <summary>Quits without saving and starts the program afresh, with no data and the default settings and window places.</summary>
     Public Sub Fresh()
         Start()
         Reset()
-        If [Get](Function() WriteF) Then Reply(DialogResult.No)
-        Restart()
+        Restart(Sub()
+                    IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat"))
+                    Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\" & ProjectSubFolder, False)
+                End Sub)
         Reset()
     End Sub
 
