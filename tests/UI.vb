@@ -62,10 +62,21 @@ Friend Module UI
     ''' </summary>
     Public Sub Restart(Optional ByVal Between As Action = Nothing)
         Start()
-        ' Unsaved data asks at the quit; with no answer queued for it, it is not saved.
-        If [Get](Function() WriteF) AndAlso Answers.Count = 0 Then Reply(DialogResult.No)
-        Main.BeginInvoke(New Action(AddressOf Main.Close))
-        If Not App.Join(60000) Then Main = Nothing : Throw New TimeoutException("the program did not quit")
+        For Attempt As Integer = 1 To 3
+            ' Unsaved data asks at the quit; with no answer queued for it, it is not saved.
+            If [Get](Function() WriteF) AndAlso Answers.Count = 0 Then Reply(DialogResult.No)
+            ' A dialog a test left open would make the main window ignore its close.
+            Main.BeginInvoke(New Action(
+                Sub()
+                    For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                        If F.Modal AndAlso F.Visible Then F.DialogResult = DialogResult.Cancel
+                    Next
+                End Sub))
+            Threading.Thread.Sleep(300)
+            Main.BeginInvoke(New Action(AddressOf Main.Close))
+            If App.Join(20000) Then Exit For
+            If Attempt = 3 Then Main = Nothing : Throw New TimeoutException("the program did not quit")
+        Next
         Main = Nothing
         If Between IsNot Nothing Then Between()
         ClearModules()
