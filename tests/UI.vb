@@ -89,7 +89,11 @@ Friend Module UI
         Reset()
         Restart(Sub()
                     IO.File.Delete(IO.Path.Combine(LocalAppDataPath, "TT.dat"))
-                    Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\" & ProjectSubFolder, False)
+                    Try
+                        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\" & ProjectSubFolder, False)
+                    Catch ex As InvalidOperationException
+                        ' Mono's registry now and then refuses the tree; the places stay then.
+                    End Try
                 End Sub)
         Reset()
     End Sub
