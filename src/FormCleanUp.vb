@@ -117,7 +117,7 @@ Partial Public Class FormCleanUp
         For i = 1 To NA
             FlagT(DAT(i)) = True
         Next
-        For i = 1 To NT
+        For i = NT To 1 Step -1
             If FlagT(i) = False Then
                 For j = 1 To NT
                     If TNo(j) = i Then TNo(j) = 0 Else If TNo(j) > i Then TNo(j) -= 1
@@ -162,7 +162,7 @@ Partial Public Class FormCleanUp
         For i = 1 To NA
             FlagF(DAF(i)) = True
         Next
-        For i = 1 To NF
+        For i = NF To 1 Step -1
             If FlagF(i) = False Then
                 For j = 1 To NF
                     If FNo(j) = i Then FNo(j) = 0 Else If FNo(j) > i Then FNo(j) -= 1

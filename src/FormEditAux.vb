@@ -137,6 +137,9 @@ Friend Class FormEditAux
                 ' The defaults are already applied, so the dialog still opens with them.
                 MsgOkE("データに誤りがありました。")
             End If
+        Else
+            ' An empty 指定 opens as 指定なし, whatever the dialog showed before.
+            Me.optFree.Checked = True : Me.chkCont.Checked = False : Me.chkLink.Checked = False
         End If
 
         If (ModeNo = 1) And Jisuu <= NHour Then

@@ -504,10 +504,10 @@ Partial Friend Class FormMain
     '''' 機能：　［終了】　メニューの選択
     '''' </summary>
     Private Sub mnuEnd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEnd.Click
-        ' Close runs the form's closing handlers first. The End after it then stops the whole
-        ' program at once, so no further code runs.
+        ' Close runs the form's closing handlers first; only when the window really closed
+        ' (no キャンセル at the save question) does End stop the whole program.
         Me.Close()
-        End
+        If Me.IsDisposed Then End
     End Sub
 #End Region
 #Region "メニューの設定　［編集】"

@@ -430,7 +430,7 @@ Friend Class FormModifyF
 		P = FTable(FNo(PosF), PD, PH) Mod 100
 		
 		With FormMain
-			.mnuFix.Text = "固定(&PosF)"
+			.mnuFix.Text = "固定(&F)"
 			.mnuFlex.Text = "半固定(&Q)"
 			.mnuSuppress.Text = "禁止(&P)"
 			

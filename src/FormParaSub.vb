@@ -68,6 +68,8 @@ Friend Class FormParaSub
         Dim S As String
 
         With DataGridView1
+            ' The grid starts empty: one window serves every sub-editor.
+            .Rows.Clear()
             .RowCount = N
             .ColumnCount = 1 + Len(ColTitle) - Len(Replace(ColTitle, ",", ""))
             .TopLeftHeaderCell.Value = RowTitle

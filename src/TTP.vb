@@ -106,6 +106,17 @@ Module TTP
                 SetClipData()
                 MsgOkI("クリップボードにデータをコピーしました。")
             Case 3 'ファイル
+                Dim F As String = ""
+                InputSaveFileName(F, ".txt")
+                If Not OkF Then Exit Sub
+                ClipT = ""
+                If Not WeekVF(MenuNo) Then '連
+                    ClipMA()
+                Else
+                    ClipMB()
+                End If
+                IO.File.WriteAllText(F, ClipT, System.Text.Encoding.GetEncoding("shift_jis"))
+                MsgOkI("ファイルにデータを書き込みました。")
             Case Else
         End Select
     End Sub

@@ -91,8 +91,7 @@ Partial Module VBAll
             If Not F Then MsgOkE("最新版の情報を取得できませんでした。" & vbCrLf & ex.Message)
             Exit Sub
         End Try
-        ' Versions are compared as "d.dd" strings, as the file loader does.
-        If NewVer > FileVer Then
+        If Val(NewVer) > Val(FileVer) Then
             If MsgYesNo("最新版 Ver" & NewVer & " があります（お使いのバージョンは Ver" & FileVer & "）。" & vbCrLf & "ホームページを開きますか？") = vbYes Then
                 ' Without a browser on the host the start would end here, so the failure is only told.
                 Try

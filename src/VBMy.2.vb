@@ -247,7 +247,8 @@ Partial Module VBMy
             For I = 1 To NT : TP(TNo(I)) = I : Next
             For I = 1 To NC : CP(CNo(I)) = I : Next
             For I = 1 To NF : FP(FNo(I)) = I : Next
-            ExistTableF = True
+            ' A file saved in timetable mode before 新規割付 holds no table yet (SetTT2 sets NX).
+            ExistTableF = NX > 0
         End If
         srClose()
         ModeNo = M

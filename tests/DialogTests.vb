@@ -85,9 +85,9 @@ Public Class DialogTests
     ''' Clicks the menu item or button later on the UI thread and waits until the modal T it opens
     ''' is up; the test then fills it in. Dialogs that open further modal windows are driven so.
     ''' </summary>
-    Private Shared Sub OpenModal(Of T As Form)(ByVal Item As Func(Of Object))
+    Private Shared Sub OpenModal(Of T As Form)(ByVal Item As Func(Of Object), Optional ByVal Again As Boolean = False)
         Dim Up As Boolean
-        Fresh(Of T)()
+        If Not Again Then Fresh(Of T)()
         UI.OnDialog(Of T)(Sub(F) Up = True)
         UI.Run(Sub()
                    Dim X As Object = Item()
@@ -191,6 +191,25 @@ Public Class DialogTests
                        Assert.False(UI.Forms.FormCheckLen.LoadF)
                    Finally
                        LenT = T0 : LenS = S0 : LenK = K0
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LabelLengthCheckCutsAJapaneseNameWhereItsWidthPassesTheLimit()
+        MakeSchool({({"長い名前の先生"}), ({"佐藤"})}, Lessons)
+        UI.Run(Sub()
+                   Dim T0 As Integer = LenT
+                   Try
+                       LenT = 8
+                       UI.Main.mnuSureLabelLength.PerformClick()
+                       ' Each character is two columns wide: the fifth passes 8.
+                       With UI.Forms.FormCheckLen
+                           Assert.Equal({"【教師名】", "長い名前  の先生"}, {CStr(.List1.Items(0)), CStr(.List1.Items(1))})
+                           Assert.Equal(2, .List1.Items.Count)
+                       End With
+                   Finally
+                       LenT = T0
                    End Try
                End Sub)
     End Sub
@@ -354,6 +373,32 @@ Public Class DialogTests
         UI.Run(Sub()
                    Assert.Equal(2, BunruiP(1))
                    Assert.Equal(Bunrui(2), DataF(1, 4))
+                   P.btnCancel.PerformClick()
+               End Sub)
+        UI.Run(Sub() Assert.Empty(UI.Unexpected))
+    End Sub
+
+    <Fact>
+    Public Sub SubEditorShownAgainShowsAndStoresOnlyItsOwnData()
+        ToMain(True)
+        OpenModal(Of FormPara)(Function() UI.Main.mnuParaModifyR1)
+        Dim P As FormPara = UI.Get(Function() Open(Of FormPara)())
+        OpenModal(Of FormParaSub)(Function() P.btnParaS)
+        UI.Run(Sub()
+                   With Open(Of FormParaSub)()
+                       .DataGridView1.Rows(0).Cells(0).Value = "国語" : .DataGridView1.Rows(0).Cells(1).Value = "文系"
+                       .DataGridView1.Rows(1).Cells(0).Value = "数学" : .DataGridView1.Rows(1).Cells(1).Value = "理系"
+                       .btnOK.PerformClick()
+                   End With
+               End Sub)
+        ' The window of 同一科目 shows 連続禁止科目 next.
+        OpenModal(Of FormParaSub)(Function() P.btnParaL, True)
+        UI.Run(Sub()
+                   With Open(Of FormParaSub)()
+                       Assert.Equal("", CStr(.DataGridView1.Rows(0).Cells(0).Value) & CStr(.DataGridView1.Rows(0).Cells(1).Value))
+                       .btnOK.PerformClick()
+                   End With
+                   Assert.Equal(0, NL)
                    P.btnCancel.PerformClick()
                End Sub)
         UI.Run(Sub() Assert.Empty(UI.Unexpected))

@@ -224,4 +224,35 @@ Public Class FileTests
         Assert.Equal(1, UI.Messages.Count)
         Assert.Empty(UI.Unexpected)
     End Sub
+
+    <Fact>
+    Public Sub FirstStartOpensTheFourSamplesFromTheRecentList()
+        UI.Fresh()
+        Dim Samples() As String = {"高校サンプル.ttd", "高校サンプル.ttm", "中学サンプル.ttd", "中学サンプル.ttm"}
+        ' The program's folder (SysPath) is the test host's here: the build's copies beside TT.exe go there.
+        For Each N As String In Samples
+            IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, N), IO.Path.Combine(UI.Get(Function() SysPath), N), True)
+        Next
+        For Each N As String In Samples
+            Dim F As String = IO.Path.Combine(UI.Get(Function() SysPath), N)
+            OpenRecent(F)
+            If F.EndsWith(".ttd") Then
+                UI.Run(Sub()
+                           Assert.Equal({cModeData, 8}, {ModeNo, DNT})
+                           Assert.InRange(DNA, 29, 32)
+                           Assert.Equal(DataA(1, 1), FormDataA(FormNoA).DataGridView1.Rows(0).Cells(0).Value)
+                       End Sub)
+            Else
+                ' Saved before 新規割付: the program waits in timetable mode, where 新規割付 places every lesson.
+                UI.Run(Sub() Assert.Equal({cModeMake, 8}, {ModeNo, NT}))
+                UI.OnDialog(Of FormAssignPause)(Sub(D) D.btnOK.PerformClick())
+                UI.OnDialog(Of FormPara)(Sub(D) D.btnOK.PerformClick())
+                UI.Reply(DialogResult.OK)
+                UI.Run(Sub() UI.Main.mnuTryNew.PerformClick())
+                Assert.Matches("割付率は (\d+)/\1 コマ", UI.Messages(UI.Messages.Count - 1))
+                UI.Run(Sub() WriteF = False)
+            End If
+        Next
+        Assert.Empty(UI.Unexpected)
+    End Sub
 End Class

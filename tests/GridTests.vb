@@ -176,8 +176,16 @@ Public Class GridTests
                    Put(A, 1, 8, "")
                    ' A row without 時数 opens no editor.
                    Put(A, 4, 8, "")
+                   ' The same dialog, fixed on 月1 for one row, opens an empty 指定 as 指定なし.
+                   UI.OnDialog(Of FormEditAux)(Sub(F)
+                                                   F.optFix.Checked = True
+                                                   F.btnOK.PerformClick()
+                                               End Sub)
+                   Put(A, 2, 8, "")
+                   UI.OnDialog(Of FormEditAux)(Sub(F) F.btnOK.PerformClick())
+                   Put(A, 3, 8, "")
                    GetDataAll()
-                   Assert.Equal("*", DataA(1, 8))
+                   Assert.Equal({"*", ChangeDHString(1, 1), ""}, {DataA(1, 8), DataA(2, 8), DataA(3, 8)})
                    Assert.Equal(3, DNA)
                    Assert.Empty(UI.Unexpected)
                    DropDialogs()
@@ -525,5 +533,19 @@ Public Class GridTests
                    Forms.FormDataError.Close()
                    Assert.Empty(UI.Unexpected)
                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitCancelledAtTheSaveQuestionKeepsTheProgramAndTheChange()
+        UI.Run(Sub() NewData())
+        UI.Reply(DialogResult.Cancel)   ' データを保存しますか？
+        UI.Run(Sub() UI.Main.mnuEnd.PerformClick())
+        UI.Run(Sub()
+                   Assert.True(UI.Main.Visible)
+                   Assert.True(WriteF)
+                   Assert.Equal("山田,国語,1A,2/", Grid(FormDataA(FormNoA), 1, 1))
+               End Sub)
+        Assert.EndsWith("を保存しますか？", UI.Messages.Single)
+        Assert.Empty(UI.Unexpected)
     End Sub
 End Class

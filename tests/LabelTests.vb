@@ -15,9 +15,9 @@ Public Class LabelTests
 
     ''' <summary>
     ''' From a fresh start, three teachers, two classes, a room and six lessons (16 periods) through
-    ''' 時間割作成へ and 新規割付, as a user answers the questions.
+    ''' 時間割作成へ and 新規割付, as a user answers the questions; Unused teachers teach nothing.
     ''' </summary>
-    Private Shared Sub Make()
+    Private Shared Sub Make(ByVal ParamArray Unused() As String)
         UI.Fresh()
         UI.Run(Sub()
                    For i = 1 To 10
@@ -28,6 +28,7 @@ Public Class LabelTests
                        For j = 1 To 3 : DataS(i, j) = "" : Next
                    Next
                    DNT = 3 : DataT(1, 1) = "山田" : DataT(2, 1) = "佐藤" : DataT(3, 1) = "鈴木"
+                   For Each T As String In Unused : DNT += 1 : DataT(DNT, 1) = T : Next
                    DNC = 2 : DataC(1, 1) = "1A" : DataC(2, 1) = "1B"
                    DNS = 3 : DataS(1, 1) = "国語" : DataS(2, 1) = "数学" : DataS(3, 1) = "英語"
                    DNF = 1 : DataF(1, 1) = "理科室"
@@ -216,6 +217,30 @@ Public Class LabelTests
                    Assert.Equal(Before, Names(UI.Forms.FormModifyT.Combo1))
                    UI.Main.mnuNext.PerformClick()
                    Assert.Equal({T3, T1, T2}, {TNo(1), TNo(2), TNo(3)})
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CleanUpDropsUnusedTeachersAndKeepsTheOrderOfTheRest()
+        Make("伊藤", "高橋")
+        UI.Run(Sub()
+                   ' An order as 順序の変更 leaves it, the unused 伊藤 and 高橋 apart.
+                   Dim Order() As String = {"高橋", "山田", "鈴木", "伊藤", "佐藤"}
+                   For I As Integer = 1 To 5
+                       TNo(I) = Array.IndexOf(TName, Order(I - 1)) : TP(TNo(I)) = I
+                   Next
+               End Sub)
+        UI.OnDialog(Of FormCleanUp)(Sub(F)
+                                        F.chkT.Checked = True
+                                        F.btnOK.PerformClick()
+                                    End Sub)
+        UI.Reply(DialogResult.Yes)      ' 未使用データを削除してもよろしいですか？
+        UI.Reply(DialogResult.OK)
+        UI.Run(Sub() Click(UI.Main.MenuTool, UI.Main.mnuCleanUp))
+        UI.Run(Sub()
+                   Assert.Equal(3, NT)
+                   Assert.Equal({"山田", "鈴木", "佐藤"}, {TName(TNo(1)), TName(TNo(2)), TName(TNo(3))})
+                   Assert.Empty(UI.Unexpected)
                End Sub)
     End Sub
 

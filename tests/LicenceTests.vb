@@ -122,8 +122,9 @@ Public Class LicenceTests
         Begin()
         Dim Stub As String = New Uri(IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "TTVersion.txt"))).AbsoluteUri
         UI.Reply(DialogResult.No)
-        WithSetting("VerUp", "VerUpURL", VersionFile("9.99"), Sub() Click(UI.Main.mnuHelpVerUp))
-        Assert.Equal("最新版 Ver9.99 があります（お使いのバージョンは Ver" & FileVer & "）。" & vbCrLf & "ホームページを開きますか？", UI.Messages.Single)
+        ' Versions are compared as numbers: 10.00 is newer than 8.13.
+        WithSetting("VerUp", "VerUpURL", VersionFile("10.00"), Sub() Click(UI.Main.mnuHelpVerUp))
+        Assert.Equal("最新版 Ver10.00 があります（お使いのバージョンは Ver" & FileVer & "）。" & vbCrLf & "ホームページを開きますか？", UI.Messages.Single)
         UI.Reset() : UI.Reply(DialogResult.OK)
         WithSetting("VerUp", "VerUpURL", Stub, Sub() Click(UI.Main.mnuHelpVerUp))
         Assert.Equal("最新版は Ver8.13 です。" & vbCrLf & "お使いのバージョン（Ver" & FileVer & "）は最新です。", UI.Messages.Single)

@@ -92,6 +92,11 @@ Public Class PrintTests
         Next
     End Sub
 
+    ''' <summary>Ctrl+F as the user presses it in the dialog (KeyPreview: the form's KeyDown handlers run).</summary>
+    Private Shared Sub CtrlF(ByVal F As Form)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {New KeyEventArgs(Keys.Control Or Keys.F)})
+    End Sub
+
     ''' <summary>The files the PDF printer has written so far.</summary>
     Private Shared Function PdfFiles() As List(Of String)
         Dim D = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -106,7 +111,7 @@ Public Class PrintTests
             For Each F In PdfFiles()
                 If Before.Contains(F) Then Continue For
                 Dim P As New Diagnostics.Process
-                P.StartInfo = New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & F & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+                P.StartInfo = New Diagnostics.ProcessStartInfo("pdftotext", "-layout -enc UTF-8 """ & F & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .StandardOutputEncoding = Text.Encoding.UTF8}
                 P.Start()
                 Dim S = P.StandardOutput.ReadToEnd()
                 P.WaitForExit()
@@ -152,7 +157,9 @@ Public Class PrintTests
         Assert.Equal(2, PageCount(Text))
         Assert.Contains("教師名一覧", Text)
         Assert.Contains(Format(Now, "yyyy/MM/dd"), Text)
-        Assert.Matches("1 +教師001 +10", Text)
+        ' The row numbers come out in the PDF as Type 3 glyphs with the IPA fonts, which
+        ' pdftotext can't read back.
+        Assert.Matches("教師001 +10", Text)
         Assert.Empty(UI.Unexpected)
     End Sub
 
@@ -231,6 +238,8 @@ Public Class PrintTests
                                        Buttons.AddRange({F.btnPrint.Enabled, F.btnPreview.Enabled, F.btnPrinter.Enabled})
                                        F.chkClip.Checked = True
                                        Buttons.Add(F.btnClip.Enabled)
+                                       ' Ctrl+F (to a file) does nothing either: no save dialog opens.
+                                       CtrlF(F)
                                        F.btnCancel.PerformClick()
                                    End Sub)
         FileMenu(Function() UI.Main.mnuPrintTableT)
@@ -348,6 +357,42 @@ Public Class PrintTests
             If C.StartsWith("""国語" & vbLf & "1-") Then N += 1
         Next
         Assert.Equal(6, N)
+        Assert.Empty(UI.Unexpected)
+    End Sub
+
+    ''' <summary>
+    ''' Ctrl+F in 教師一覧表 behind the registration (set by the test itself): the table goes to the
+    ''' file named in the save dialog, in Shift-JIS, as the rows the clipboard output copies.
+    ''' </summary>
+    <Fact>
+    Public Sub CtrlFWritesTheTableToTheNamedFile()
+        MakeTimetable()
+        Dim Name As String = IO.Path.Combine(IO.Path.GetTempPath(), "PrintTests_table.txt")
+        IO.File.Delete(Name)
+        UI.Run(Sub() UsableA = True)
+        Try
+            UI.OnDialog(Of FormPrintM)(Sub(F) CtrlF(F))
+            UI.OnDialog(Of Form)(
+                Sub(D)
+                    Dim Dlg As FileDialog = UI.Main.SaveFileDialog1
+                    Dim Fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", Fl).GetValue(Dlg), ComboBox).Text = Name
+                    CType(GetType(FileDialog).GetField("openSaveButton", Fl).GetValue(Dlg), Button).PerformClick()
+                End Sub)
+            UI.Reply(DialogResult.OK)
+            FileMenu(Function() UI.Main.mnuPrintTableT)
+            UI.Reply(DialogResult.OK)
+            Dim Clip = UI.Get(Function()
+                                  OutPutNo = 2
+                                  PrintTTM()
+                                  Return Clipboard.GetText()
+                              End Function)
+            Assert.Equal(Clip, IO.File.ReadAllText(Name, Text.Encoding.GetEncoding("shift_jis")))
+            Assert.StartsWith(vbTab & "月" & vbTab, Clip)
+        Finally
+            UI.Run(Sub() UsableA = False)
+        End Try
+        Assert.Equal({"ファイルにデータを書き込みました。", "クリップボードにデータをコピーしました。"}, UI.Messages.ToArray)
         Assert.Empty(UI.Unexpected)
     End Sub
 End Class

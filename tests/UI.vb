@@ -172,13 +172,14 @@ Friend Module UI
 
     Private Sub Answer(ByVal sender As Object, ByVal e As EventArgs)
         Dim Open As New List(Of Form)
-        ' Mono shows a file dialog again through the same window: a hidden one counts as new.
         Seen.RemoveWhere(Function(F) Not F.Visible)
         For Each F As Form In Application.OpenForms
             If F.Modal AndAlso F.Visible AndAlso Not Seen.Contains(F) Then Open.Add(F)
         Next
         For Each F As Form In Open
-            Seen.Add(F)
+            ' A window hidden (Mono shows a file dialog again through the same one, the program a
+            ' dialog through its default instance) counts as new when it is shown again.
+            If Seen.Add(F) Then AddHandler F.VisibleChanged, Sub() If Not F.Visible Then Seen.Remove(F)
             If F.GetType.Name = "MessageBoxForm" Then Messages.Add(TextOf(F))
             Dim Act As Action(Of Form) = Nothing
             SyncLock Answers
