@@ -391,7 +391,8 @@ Public Class DialogTests
                        .btnOK.PerformClick()
                    End With
                End Sub)
-        ' The window of 同一科目 shows 連続禁止科目 next.
+        ' The window of 同一科目, once closed, shows 連続禁止科目 next.
+        Until(Function() Open(Of FormParaSub)() Is Nothing)
         OpenModal(Of FormParaSub)(Function() P.btnParaL, True)
         UI.Run(Sub()
                    With Open(Of FormParaSub)()

@@ -10,13 +10,7 @@ Public Class FileTests
     ''' <summary>ファイル > 開く, choosing F in the file dialog (Mono's, filled in as a user does); the
     ''' message boxes that follow get the Replies.</summary>
     Private Shared Sub OpenByMenu(ByVal F As String, ByVal ParamArray Replies() As DialogResult)
-        UI.OnDialog(Of Form)(
-            Sub(D)
-                Dim Dlg As FileDialog = UI.Main.OpenFileDialog1
-                Dim Fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Fl).GetValue(Dlg), ComboBox).Text = F
-                CType(GetType(FileDialog).GetField("openSaveButton", Fl).GetValue(Dlg), Button).PerformClick()
-            End Sub)
+        UI.OnFileDialog(UI.Main.OpenFileDialog1, F)
         For Each R As DialogResult In Replies : UI.Reply(R) : Next
         UI.Run(Sub() UI.Main.mnuFileOpen.PerformClick())
     End Sub

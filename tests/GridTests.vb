@@ -4,6 +4,8 @@
 ''' the sheets' own handlers.
 ''' </summary>
 Public Class GridTests
+    Implements IClassFixture(Of UI.FreshStart)
+
     Private Shared ReadOnly Property Forms As Global.TT.My.MyProject.MyForms
         Get
             Return Global.TT.My.MyProject.Forms

@@ -372,13 +372,7 @@ Public Class PrintTests
         UI.Run(Sub() UsableA = True)
         Try
             UI.OnDialog(Of FormPrintM)(Sub(F) CtrlF(F))
-            UI.OnDialog(Of Form)(
-                Sub(D)
-                    Dim Dlg As FileDialog = UI.Main.SaveFileDialog1
-                    Dim Fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", Fl).GetValue(Dlg), ComboBox).Text = Name
-                    CType(GetType(FileDialog).GetField("openSaveButton", Fl).GetValue(Dlg), Button).PerformClick()
-                End Sub)
+            UI.OnFileDialog(UI.Main.SaveFileDialog1, Name)
             UI.Reply(DialogResult.OK)
             FileMenu(Function() UI.Main.mnuPrintTableT)
             UI.Reply(DialogResult.OK)

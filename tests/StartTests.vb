@@ -1,7 +1,7 @@
 Public Class StartTests
     <Fact>
     Public Sub StartsInDataModeWithTheLessonSheet()
-        UI.Start()
+        UI.Fresh()
         UI.Run(Sub()
                    Assert.Equal(cModeData, ModeNo)
                    Assert.True(FormDataA(FormNoA).LoadF)

@@ -156,6 +156,23 @@ Friend Module UI
         End SyncLock
     End Sub
 
+    ''' <summary>The next modal window is the file dialog Dlg (Mono's): F is typed in and chosen, as a user does.</summary>
+    Public Sub OnFileDialog(ByVal Dlg As FileDialog, ByVal F As String)
+        OnDialog(Of Form)(
+            Sub(D)
+                Dim Fl = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Fl).GetValue(Dlg), ComboBox).Text = F
+                CType(GetType(FileDialog).GetField("openSaveButton", Fl).GetValue(Dlg), Button).PerformClick()
+            End Sub)
+    End Sub
+
+    ''' <summary>A fixture for a class whose tests begin in data mode: the program starts afresh before the first.</summary>
+    Public Class FreshStart
+        Public Sub New()
+            Fresh()
+        End Sub
+    End Class
+
     ''' <summary>Drops queued answers and the notes of earlier tests.</summary>
     Public Sub Reset()
         SyncLock Answers
