@@ -85,9 +85,9 @@ Public Class DialogTests
     ''' Clicks the menu item or button later on the UI thread and waits until the modal T it opens
     ''' is up; the test then fills it in. Dialogs that open further modal windows are driven so.
     ''' </summary>
-    Private Shared Sub OpenModal(Of T As Form)(ByVal Item As Func(Of Object), Optional ByVal Again As Boolean = False)
+    Private Shared Sub OpenModal(Of T As Form)(ByVal Item As Func(Of Object))
         Dim Up As Boolean
-        If Not Again Then Fresh(Of T)()
+        Fresh(Of T)()
         UI.OnDialog(Of T)(Sub(F) Up = True)
         UI.Run(Sub()
                    Dim X As Object = Item()
@@ -383,22 +383,22 @@ Public Class DialogTests
         ToMain(True)
         OpenModal(Of FormPara)(Function() UI.Main.mnuParaModifyR1)
         Dim P As FormPara = UI.Get(Function() Open(Of FormPara)())
-        OpenModal(Of FormParaSub)(Function() P.btnParaS)
+        ' The window of 同一科目 shows 連続禁止科目 next (one run: no other window between them).
+        Fresh(Of FormParaSub)()
+        UI.OnDialog(Of FormParaSub)(Sub(S)
+                                        S.DataGridView1.Rows(0).Cells(0).Value = "国語" : S.DataGridView1.Rows(0).Cells(1).Value = "文系"
+                                        S.DataGridView1.Rows(1).Cells(0).Value = "数学" : S.DataGridView1.Rows(1).Cells(1).Value = "理系"
+                                        S.btnOK.PerformClick()
+                                    End Sub)
+        Dim Shown As String = Nothing
+        UI.OnDialog(Of FormParaSub)(Sub(S)
+                                        Shown = CStr(S.DataGridView1.Rows(0).Cells(0).Value) & CStr(S.DataGridView1.Rows(0).Cells(1).Value)
+                                        S.btnOK.PerformClick()
+                                    End Sub)
         UI.Run(Sub()
-                   With Open(Of FormParaSub)()
-                       .DataGridView1.Rows(0).Cells(0).Value = "国語" : .DataGridView1.Rows(0).Cells(1).Value = "文系"
-                       .DataGridView1.Rows(1).Cells(0).Value = "数学" : .DataGridView1.Rows(1).Cells(1).Value = "理系"
-                       .btnOK.PerformClick()
-                   End With
-               End Sub)
-        ' The window of 同一科目, once closed, shows 連続禁止科目 next.
-        Until(Function() Open(Of FormParaSub)() Is Nothing)
-        OpenModal(Of FormParaSub)(Function() P.btnParaL, True)
-        UI.Run(Sub()
-                   With Open(Of FormParaSub)()
-                       Assert.Equal("", CStr(.DataGridView1.Rows(0).Cells(0).Value) & CStr(.DataGridView1.Rows(0).Cells(1).Value))
-                       .btnOK.PerformClick()
-                   End With
+                   P.btnParaS.PerformClick()
+                   P.btnParaL.PerformClick()
+                   Assert.Equal("", Shown)
                    Assert.Equal(0, NL)
                    P.btnCancel.PerformClick()
                End Sub)
