@@ -97,28 +97,30 @@ Module TTP
                     PrinterObject.HasMorePages = False
                 End If
             Case 2 'クリップボード
-                ClipT = ""
-                If Not WeekVF(MenuNo) Then '連
-                    ClipMA()
-                Else
-                    ClipMB()
-                End If
+                ClipTTM()
                 SetClipData()
                 MsgOkI("クリップボードにデータをコピーしました。")
             Case 3 'ファイル
                 Dim F As String = ""
                 InputSaveFileName(F, ".txt")
                 If Not OkF Then Exit Sub
-                ClipT = ""
-                If Not WeekVF(MenuNo) Then '連
-                    ClipMA()
-                Else
-                    ClipMB()
-                End If
+                ClipTTM()
                 IO.File.WriteAllText(F, ClipT, System.Text.Encoding.GetEncoding("shift_jis"))
                 MsgOkI("ファイルにデータを書き込みました。")
             Case Else
         End Select
+    End Sub
+    ''' <summary>
+    ''' Builds the chosen table as text in ClipT for the clipboard and the file. WeekVF False selects
+    ''' the vertical layout (ClipMA), True the horizontal one (ClipMB).
+    ''' </summary>
+    Private Sub ClipTTM()
+        ClipT = ""
+        If Not WeekVF(MenuNo) Then '連
+            ClipMA()
+        Else
+            ClipMB()
+        End If
     End Sub
     Private Sub PrintMA() '連（縦）
         Dim N1, N2, NX, NY As Integer

@@ -106,11 +106,6 @@ Public Class DialogTests
         Loop
     End Sub
 
-    ''' <summary>The key as the user presses it on the control (its KeyDown handlers run).</summary>
-    Private Shared Sub Press(ByVal C As Control, ByVal K As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {New KeyEventArgs(K)})
-    End Sub
-
     Private Shared Function TeacherNo(ByVal Name As String) As Integer
         For I As Integer = 1 To NT
             If TName(I) = Name Then Return I
@@ -141,7 +136,7 @@ Public Class DialogTests
                    Assert.Contains("高橋", CStr(E.List1.Items(0)))
                    Assert.Contains("123", CStr(E.List1.Items(1)))
                    E.List1.SelectedIndex = 1
-                   Press(E.List1, Keys.Enter)
+                   UI.Press(E.List1, Keys.Enter)
                    Assert.Same(FormDataA(FormNoA), UI.Main.ActiveMdiChild)
                    Dim Cell = FormDataA(FormNoA).DataGridView1.CurrentCell
                    Assert.Equal({2, 3}, {Cell.RowIndex, Cell.ColumnIndex})
@@ -415,11 +410,11 @@ Public Class DialogTests
         UI.Run(Sub()
                    Dim S = Open(Of FormParaSub)()
                    S.DataGridView1.CurrentCell = S.DataGridView1.Rows(0).Cells(0)
-                   Press(S.DataGridView1, Keys.Enter)
+                   UI.Press(S.DataGridView1, Keys.Enter)
                    Assert.True(S.cmbEdit.Visible)
                    Assert.Equal(NHour + 1, S.cmbEdit.Items.Count)
                    S.cmbEdit.Text = CStr(NHour + 1)
-                   Press(S.cmbEdit, Keys.Enter)
+                   UI.Press(S.cmbEdit, Keys.Enter)
                End Sub)
         UI.Run(Sub()
                    Assert.Equal({ErrOutNum}, UI.Messages)

@@ -92,11 +92,6 @@ Public Class PrintTests
         Next
     End Sub
 
-    ''' <summary>Ctrl+F as the user presses it in the dialog (KeyPreview: the form's KeyDown handlers run).</summary>
-    Private Shared Sub CtrlF(ByVal F As Form)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {New KeyEventArgs(Keys.Control Or Keys.F)})
-    End Sub
-
     ''' <summary>The files the PDF printer has written so far.</summary>
     Private Shared Function PdfFiles() As List(Of String)
         Dim D = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -239,7 +234,7 @@ Public Class PrintTests
                                        F.chkClip.Checked = True
                                        Buttons.Add(F.btnClip.Enabled)
                                        ' Ctrl+F (to a file) does nothing either: no save dialog opens.
-                                       CtrlF(F)
+                                       UI.Press(F, Keys.Control Or Keys.F)
                                        F.btnCancel.PerformClick()
                                    End Sub)
         FileMenu(Function() UI.Main.mnuPrintTableT)
@@ -371,7 +366,7 @@ Public Class PrintTests
         IO.File.Delete(Name)
         UI.Run(Sub() UsableA = True)
         Try
-            UI.OnDialog(Of FormPrintM)(Sub(F) CtrlF(F))
+            UI.OnDialog(Of FormPrintM)(Sub(F) UI.Press(F, Keys.Control Or Keys.F))
             UI.OnFileDialog(UI.Main.SaveFileDialog1, Name)
             UI.Reply(DialogResult.OK)
             FileMenu(Function() UI.Main.mnuPrintTableT)

@@ -166,6 +166,11 @@ Friend Module UI
             End Sub)
     End Sub
 
+    ''' <summary>The key as the user presses it on the control (its KeyDown handlers run; on a form with KeyPreview, the form's).</summary>
+    Public Sub Press(ByVal C As Control, ByVal K As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {New KeyEventArgs(K)})
+    End Sub
+
     ''' <summary>A fixture for a class whose tests begin in data mode: the program starts afresh before the first.</summary>
     Public Class FreshStart
         Public Sub New()
