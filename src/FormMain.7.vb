@@ -568,11 +568,11 @@ Partial Friend Class FormMain
                     ChangeToM()
                 Else
                     RefreshFormM()
-                    If NC > 0 Then
+                    If ExistTableF AndAlso NC > 0 Then
                         FormModifyC.Show()
                     End If
 
-                    If NT > 0 Then
+                    If ExistTableF AndAlso NT > 0 Then
                         FormModifyT.Show()
                     End If
                 End If
@@ -585,11 +585,11 @@ Partial Friend Class FormMain
                     ChangeToM()
                 Else
                     RefreshFormM()
-                    If NC > 0 Then
+                    If ExistTableF AndAlso NC > 0 Then
                         FormModifyC.Show()
                     End If
 
-                    If NT > 0 Then
+                    If ExistTableF AndAlso NT > 0 Then
                         FormModifyT.Show()
                     End If
                 End If

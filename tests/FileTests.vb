@@ -156,18 +156,19 @@ Public Class FileTests
 
     <Fact>
     Public Sub OldDataFileOpensAsData()
-        ' Fixed-width records: names 8 (teacher) or 6 wide, then a field of NHour (6) per day.
+        ' Fixed-width records in Shift-JIS, as the earlier versions wrote them: names 8 (teacher) or 6
+        ' wide, a double-width character counting 2, then a field of NHour (6) per day.
         Dim F As String = TempName("old.tt1")
         System.IO.File.WriteAllText(F, String.Join(vbCrLf, {
             "5", "6", "4", "#FALSE#", "6,6,6,6,5",
             "2", "1-1", "1-2   " & Space(6) & "  *  *",
-            "1", "Yamada  " & "*".PadRight(24) & "     *",
-            "2", "Kokugo", "Sugaku",
-            "1", "Rika  02",
-            "2", "Yamada  Kokugo1-1   4", "Yamada  Sugaku1-2   2 " & Space(6) & "Rika  Jikk11",
+            "1", "山田    " & "*".PadRight(24) & "     *",
+            "2", "国語", "数学",
+            "1", "理科室02",
+            "2", "山田    国語  1-1   4", "山田    数学  1-2   2 " & Space(6) & "理科室実験11",
             "1", "SenA  1-1   1-2",
-            "1", "KokugoSugaku",
-            "1", "Ongaku"}) & vbCrLf)
+            "1", "国語  数学",
+            "1", "音楽"}) & vbCrLf, System.Text.Encoding.GetEncoding(932))
         UI.Fresh()
         OpenByMenu(F)
         UI.Run(Sub()
@@ -175,13 +176,13 @@ Public Class FileTests
                    Assert.Equal(TempName("old.ttd"), FileName)
                    Assert.Equal(5, NDay) : Assert.Equal(5, DayHour(5)) : Assert.False(HaisekiF)
                    Assert.Equal("1-2", DataC(2, 1)) : Assert.Equal("2326", DataC(2, 5)) : Assert.Equal("", DataC(1, 5))
-                   Assert.Equal("Yamada", DataT(1, 1)) : Assert.Equal("1156", DataT(1, 3))
-                   Assert.Equal("Sugaku", DataS(2, 1))
-                   Assert.Equal("Rika", DataF(1, 1)) : Assert.Equal("02", DataF(1, 2))
-                   Assert.Equal("Sugaku", FormDataA(FormNoA).DataGridView1.Rows(1).Cells(1).Value)
+                   Assert.Equal("山田", DataT(1, 1)) : Assert.Equal("1156", DataT(1, 3))
+                   Assert.Equal("数学", DataS(2, 1))
+                   Assert.Equal("理科室", DataF(1, 1)) : Assert.Equal("02", DataF(1, 2))
+                   Assert.Equal("数学", FormDataA(FormNoA).DataGridView1.Rows(1).Cells(1).Value)
                    Assert.Equal("1-2", DataA(2, 3)) : Assert.Equal("2", DataA(2, 4)) : Assert.Equal("", DataA(2, 5))
-                   Assert.Equal("Rika", DataA(2, 6)) : Assert.Equal("Jikk", DataA(2, 7)) : Assert.Equal("11", DataA(2, 8))
-                   Assert.Equal("1-2", DataR(1, 3)) : Assert.Equal("Sugaku", DataL(1, 2)) : Assert.Equal("Ongaku", DataB(1))
+                   Assert.Equal("理科室", DataA(2, 6)) : Assert.Equal("実験", DataA(2, 7)) : Assert.Equal("11", DataA(2, 8))
+                   Assert.Equal("1-2", DataR(1, 3)) : Assert.Equal("数学", DataL(1, 2)) : Assert.Equal("音楽", DataB(1))
                End Sub)
         Assert.Empty(UI.Unexpected)
     End Sub
@@ -222,7 +223,7 @@ Public Class FileTests
     <Fact>
     Public Sub FirstStartOpensTheFourSamplesFromTheRecentList()
         UI.Fresh()
-        Dim Samples() As String = {"高校サンプル.ttd", "高校サンプル.ttm", "中学サンプル.ttd", "中学サンプル.ttm"}
+        Dim Samples() As String = {"高校サンプル.ttd", "中学サンプル.ttd", "高校サンプル.ttm", "中学サンプル.ttm"}
         ' The program's folder (SysPath) is the test host's here: the build's copies beside TT.exe go there.
         For Each N As String In Samples
             IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, N), IO.Path.Combine(UI.Get(Function() SysPath), N), True)
@@ -237,8 +238,12 @@ Public Class FileTests
                            Assert.Equal(DataA(1, 1), FormDataA(FormNoA).DataGridView1.Rows(0).Cells(0).Value)
                        End Sub)
             Else
-                ' Saved before 新規割付: the program waits in timetable mode, where 新規割付 places every lesson.
-                UI.Run(Sub() Assert.Equal({cModeMake, 8}, {ModeNo, NT}))
+                ' Saved before 新規割付: the program waits in timetable mode with no table windows, also when
+                ' the first one's table was open, and 新規割付 places every lesson.
+                UI.Run(Sub()
+                           Assert.Equal({cModeMake, 8}, {ModeNo, NT})
+                           Assert.False(UI.Forms.FormModifyC.LoadF)
+                       End Sub)
                 UI.OnDialog(Of FormAssignPause)(Sub(D) D.btnOK.PerformClick())
                 UI.OnDialog(Of FormPara)(Sub(D) D.btnOK.PerformClick())
                 UI.Reply(DialogResult.OK)
