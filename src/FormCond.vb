@@ -548,6 +548,8 @@ Friend Class FormCond
     ''' </summary>
     Private Function ChangeCond() As Boolean
         Dim D, H, N As Integer
+        Dim NewHour(7) As Int32
+        Array.Copy(DayHour1, NewHour, DayHour1.Length)
 
         ' Days past the old day count get 0 periods, so a day added now counts as growing from 0.
         For D = NDay + 1 To 7
@@ -558,7 +560,7 @@ Friend Class FormCond
         ' placed lessons below.
         If NDay1 < NDay Then
             For D = NDay1 + 1 To NDay
-                DayHour1(D) = 0
+                NewHour(D) = 0
             Next D
             N = NDay
         Else
@@ -568,8 +570,8 @@ Friend Class FormCond
         ' Shrinking a day is refused if any teacher still has an entry above 0 in a removed
         ' period; e.g. going from 6 to 5 periods checks period 6 only.
         For D = 1 To N
-            If DayHour1(D) < DayHour(D) Then
-                For H = DayHour1(D) + 1 To DayHour(D)
+            If NewHour(D) < DayHour(D) Then
+                For H = NewHour(D) + 1 To DayHour(D)
                     For I As Integer = 1 To NT
                         If TTable(I, D, H) > 0 Then
                             VBAll.MsgOkE(TTM.FNWC(D, H) & "にコマがあるため、変更できません。")
