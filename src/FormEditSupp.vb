@@ -162,7 +162,7 @@ Friend Class FormEditSupp
 			' 8 × CharWidth gives D = 2.
 			D = (X - LineLeft - CharWidth * 3) \ (CharWidth * 5) + 1
 			H = (Y - LineTop - CharHeight) \ CharHeight + 1
-			If D < 1 Or D > NDay Then Exit Sub
+			If X < LineLeft + CharWidth * 3 Or D < 1 Or D > NDay Then Exit Sub
 			If H < 1 Or H > NHour Then Exit Sub
 			Picture1.Select()
 			'表示クリア
@@ -226,6 +226,7 @@ Friend Class FormEditSupp
         cHeight = CharHeight - 2
 
         GraphicsA.DrawRectangle(P1, X1, Y1, cWidth, cHeight)
+        P1.Dispose()
 		
 	End Sub
 	
@@ -234,6 +235,13 @@ Friend Class FormEditSupp
 		If Bitmap1 IsNot Nothing Then
 			e.Graphics.DrawImage(Bitmap1, 0, 0)
 		End If
+		
+	End Sub
+	
+	Private Sub FormEditSupp_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+		
+		Graphics1.Dispose()
+		Bitmap1.Dispose()
 		
 	End Sub
 End Class
