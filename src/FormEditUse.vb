@@ -77,6 +77,11 @@ Friend Class FormEditUse
     Private Sub FormEditUse_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         SaveForm(Me)
     End Sub
+    Private Sub FormEditUse_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Graphics1.Dispose()
+        Bitmap1.Dispose()
+        Bitmap1 = Nothing
+    End Sub
 
     Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
         Dim D As Integer
