@@ -742,7 +742,7 @@ Friend Class FormInputKoma
                 SP = B & vbTab & vbTab
             Else
                 SH = CStr(DataGridView1.Rows(0).Cells(0).Value) & vbTab & W & vbTab & "*" & vbTab
-                SP = B & vbTab & vbTab
+                SP = vbTab & vbTab
             End If
             '２人以上の場合、一括データも作成
             Sq = ""
