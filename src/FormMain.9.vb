@@ -121,7 +121,9 @@ Partial Friend Class FormMain
         VBMy.CharHeight = VBMy.ScreenFont.Height + 5 'フォントは高さと幅が違う(高いと幅　高さと高さではない)
         ' The difference between "AA" and "A" cancels the fixed padding MeasureString adds,
         ' leaving one character's width.
-        VBMy.CharWidth = CreateGraphics().MeasureString("AA", VBMy.ScreenFont).Width - CreateGraphics().MeasureString("A", VBMy.ScreenFont).Width
+        Using G As Graphics = CreateGraphics()
+            VBMy.CharWidth = G.MeasureString("AA", VBMy.ScreenFont).Width - G.MeasureString("A", VBMy.ScreenFont).Width
+        End Using
         VBMy.LineLeft = 0
         VBMy.LineTop = 0
         ' Shifts text left by half a character.
