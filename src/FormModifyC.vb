@@ -1607,8 +1607,10 @@ Friend Class FormModifyC
         ' The frame goes into the bitmap so a later Paint keeps it, and straight onto the box so
         ' it shows without Refresh. Drawing in PicBackColor erases it.
         GraphicsA.DrawRectangle(penObj, left, top, width, Height)
-        GraphicsA = Picture1.CreateGraphics()
-        GraphicsA.DrawRectangle(penObj, left, top, width, Height)
+        Using PicGraphics As Graphics = Picture1.CreateGraphics()
+            PicGraphics.DrawRectangle(penObj, left, top, width, Height)
+        End Using
+        penObj.Dispose()
     End Sub
     Private Sub DrawPosK(ByVal R As Integer, ByVal Color1 As Integer)
         Dim penObj As Pen
