@@ -166,6 +166,10 @@ Friend Class FormModifyMC
 
         ' Sized for one cell beyond ColND, because DisplayTable also draws one partly visible
         ' column and row.
+        Graphics1.Dispose()
+        Graphics2.Dispose()
+        Bitmap1.Dispose()
+        Bitmap2.Dispose()
         Bitmap1 = New Bitmap((3 + (KomaL * (ColND + 1))) * CharWidth + 5, (1 + ((RowND + 1) * 2)) * CharHeight + 5)
         Bitmap2 = New Bitmap((7 + (KomaL * (ColND + 1))) * CharWidth + 5, 3 * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
@@ -711,7 +715,7 @@ Friend Class FormModifyMC
                         FC = FlexForeColor : FC2 = FlexForeColor2 : BC = FlexBackColor
                     Case Is > 0
                         FC = FreeForeColor : FC2 = FreeForeColor2 : BC = FreeBackColor
-                    Case 0, -1
+                    Case 0, -1, -2
                         FC = PicForeColor : FC2 = PicForeColor : BC = PicBackColor
                 End Select
             Case 1
@@ -1035,6 +1039,9 @@ Friend Class FormModifyMC
         GraphicsA.DrawRectangle(P, X1, Y1, W1, H1)
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(P, X1, Y1, W1, H1)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        P.Dispose()
 
     End Sub
 
@@ -1131,6 +1138,9 @@ Friend Class FormModifyMC
         GraphicsA.DrawRectangle(P, X1, Y1, W1, H1)
         GraphicsA = Picture2.CreateGraphics
         GraphicsA.DrawRectangle(P, X1, Y1, W1, H1)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics2
+        P.Dispose()
 
     End Sub
 
