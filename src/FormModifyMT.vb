@@ -138,6 +138,7 @@ Friend Class FormModifyMT
             'スクロール用
             ColP = 1 : RowP = 1
             ColA = 1 : RowA = 1
+            HScroll1.Value = 1 : VScroll1.Value = 1
         End If
 
         DataL = KomaL : DataH = 2    'データの項目数
@@ -173,6 +174,8 @@ Friend Class FormModifyMT
         UpKomaCols = (Picture1.ClientRectangle.Width \ CharWidth - 7) \ CellL
         If UpKomaCols < 1 Then UpKomaCols = 1
         'Cells関連
+        Graphics1.Dispose() : Graphics2.Dispose()
+        Bitmap1.Dispose() : Bitmap2.Dispose()
         Bitmap1 = New Bitmap((3 + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
         Bitmap2 = New Bitmap((7 + KomaL * (ColND + 1)) * CharWidth + 5, 3 * CharHeight + 5)
         ' Graphics1 and Graphics2 must be recreated together with the bitmaps, or drawing would go
@@ -1067,6 +1070,9 @@ Friend Class FormModifyMT
         GraphicsA.DrawRectangle(P1, X1, Y1, X2, Y2)
         GraphicsA = Picture1.CreateGraphics()
         GraphicsA.DrawRectangle(P1, X1, Y1, X2, Y2)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        P1.Dispose()
     End Sub
 #Disable Warning BC42105 ' XML コメント内の値は関数の戻り値として有効ではありません
 #Disable Warning BC42106 ' XML コメント内の値は関数の戻り値として有効ではありません
@@ -1203,6 +1209,9 @@ Friend Class FormModifyMT
         ' Same double drawing as DrawPos, into the bitmap and onto the screen.
         GraphicsA = Picture2.CreateGraphics
         GraphicsA.DrawRectangle(P1, X, Y, X1, Y1)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics2
+        P1.Dispose()
     End Sub
 #Disable Warning BC42105 ' XML コメント内の値は関数の戻り値として有効ではありません
 #Disable Warning BC42106 ' XML コメント内の値は関数の戻り値として有効ではありません
