@@ -1302,10 +1302,12 @@ Friend Class FormModifyT
 			GraphicsA.DrawString(SName(DAS(I)), ScreenFontH, BCC, RectangleC)
 			RectangleC.Y = Y1 + ScreenFontH.Height + 1
 			GraphicsA.DrawString(GetCName(I), ScreenFontH, BCC, RectangleC)
+			BCC.Dispose()
 			
 			X2 = X2 + 1
 			PenD = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(PicBackColor))
 			GraphicsA.DrawLine(PenD, X2, Y1, X2, Y2)
+			PenD.Dispose()
 		End If
 	End Sub
 	
@@ -1471,10 +1473,13 @@ Friend Class FormModifyT
 		GraphicsA.DrawRectangle(PenC, X1, Y1, X2, Y2)
 		
 		' Drawing on the bitmap keeps the frame across repaints, and drawing straight on the
-		' control shows it at once without a Refresh. This leaves GraphicsA on the control's
-		' Graphics, so every drawing routine sets GraphicsA again before using the shared helpers.
+		' control shows it at once without a Refresh. GraphicsA is set back to the bitmap
+		' afterwards, and every drawing routine sets GraphicsA again before using the shared helpers.
 		GraphicsA = Picture1.CreateGraphics()
 		GraphicsA.DrawRectangle(PenC, X1, Y1, X2, Y2)
+		GraphicsA.Dispose()
+		GraphicsA = Graphics1
+		PenC.Dispose()
 		
 	End Sub
 	
@@ -1491,6 +1496,9 @@ Friend Class FormModifyT
 		
 		GraphicsA = Picture2.CreateGraphics()
 		GraphicsA.DrawRectangle(PenC, X1, Y1, X2, Y2)
+		GraphicsA.Dispose()
+		GraphicsA = Graphics2
+		PenC.Dispose()
 		
 	End Sub
 	
