@@ -152,8 +152,8 @@ Partial Friend Class FormPara
                 ' open.
                 If UseParaN = 0 Then
                     Call MsgOkE("割付条件が１個以上必要です。")
-                    ParaCopy(ParaGroupTop(APC)).Name = "有効"
-                    dgvParaName.Rows(0).Cells(0).Value = ParaCopy(ParaGroupTop(APC)).Name
+                    ParaCopy(ParaGroupTop(APC)).Name = If(APC = 3, "1", "有効")
+                    dgvParaName.Rows(0).Cells(0).Value = If(APC = 3, W(1), ParaCopy(ParaGroupTop(APC)).Name)
                     AP = APC
                     cmbPara.SelectedIndex = AP - 1
                     Exit Sub
@@ -701,9 +701,9 @@ Partial Friend Class FormPara
                             .Columns(J - 1).Width = 4 * FormCharWidth
                             .Columns(J - 1).HeaderCell.Value = J.ToString()
                         Next J
-                        ' Starts at the old column count, so earlier cells keep their edited
+                        ' Starts after the old column count, so earlier cells keep their edited
                         ' values. When the grid shrinks the loop does not run.
-                        For J = N0 To N
+                        For J = N0 + 1 To N
                             .Rows(0).Cells(J - 1).Value = ParaCopy(SettingP).SAfter(J).ToString()
                         Next J
 
@@ -761,7 +761,7 @@ Partial Friend Class FormPara
         Select Case Button
             Case System.Windows.Forms.MouseButtons.Left
                 If System.Windows.Forms.Control.ModifierKeys = Keys.Control Then
-                    dgvParaName.ClearSelection()
+                    dgvHour(g).ClearSelection()
                 End If
             Case System.Windows.Forms.MouseButtons.Right
                 ' Any open editor on the previously entered grid is committed before the click
