@@ -205,6 +205,7 @@ Friend Class FormPrintM
 		Dim C2, C3 As Integer
 
 		Dim C1 As Integer = lstTKoma.SelectedIndex + 1
+		If C1 < 1 Then Exit Sub
 		If TKomaF1(C1) Then
 			TKomaF1(C1) = False
 			TKomaN1 = TKomaN1 - 1
