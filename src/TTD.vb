@@ -740,7 +740,7 @@ Module TTD
 
                         If DataA(J, 3) > "" Then
 
-                            SearchGC(I, HN, C1, C2)
+                            SearchGC(J, HN, C1, C2)
 
                             For HN = C1 To C2
 
