@@ -101,10 +101,10 @@ Partial Module TTM
             GetPara(ParaP)
             DispParaNo(UseParaNo(ADX))
 
-            HH = H2 - DHX
+            HH = H2
             ' When the start would fall before hour 1, begin where the top hour LX is 1. Each
             ' later day also restarts there.
-            If HH < 1 Then HH = 1 + DHX
+            If HH - DHX < 1 Then HH = 1 + DHX
             For DD = D2 To TryDateE
                 For HX = HH To NHour
 
@@ -507,12 +507,12 @@ TeEnd:
 
     Private Sub Minus1(ByVal I As Integer)
         DLU(I) = DLU(I) - 1
-        KomaRank(I) = KomaRank(I) - 10
+        KomaRank(I) = KomaRank(I) - MSug
     End Sub
 
     Public Sub Plus1(ByVal I As Integer)
         DLU(I) = DLU(I) + 1
-        KomaRank(I) = KomaRank(I) + 10
+        KomaRank(I) = KomaRank(I) + MSug
     End Sub
 
     Public Sub SetRank(ByVal I As Integer)
