@@ -304,15 +304,15 @@ Partial Module TTM
 							
 							If CPContF Then
 								' No pair is checked across lunch or past the last period, and
-								' this also keeps H + 1 inside the day.
-								If (H <> VBMy.NHour) And (H <> (VBMy.LunchP)) Then
-									T = (VBMy.CTable(C, D, H + 1))
+								' this also keeps H + JA + 1 inside the day.
+								If (H + JA <> VBMy.NHour) And (H + JA <> (VBMy.LunchP)) Then
+									T = (VBMy.CTable(C, D, H + JA + 1))
 									If T > 0 Then
 										L1 = GetS((T Mod 10000))
 										
 										For K = 1 To (NLX)
 											If E1 = VBMy.DS1(K) And L1 = VBMy.DS2(K) Then
-												JustCPCont(C, D, H)
+												JustCPCont(C, D, H + JA)
 											End If
 										Next K
 									End If
