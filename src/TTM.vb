@@ -96,7 +96,7 @@ Partial Module TTM
                             Exit Sub
                         End If
                     ElseIf Top1 = -2 Then '併合先セキュリティ
-                        E1 = CourseP(GC(C))
+                        E1 = CourseP(GC(PDayHour2))
                         E2 = E1 + CourseN(E1)
                         For E3 = E1 To E2
                             H = CTable(E3, D, PDayHour)
