@@ -163,6 +163,7 @@ Partial Module TTM
             GraphicsA.DrawLine(Pen1, LineLeft, Y1, X2, Y1)
 
         Next J
+        Pen1.Dispose()
 
         If True Then
             ' Y1 is reused here as a character column: day names start at column 5, KomaL apart.
@@ -197,6 +198,7 @@ Partial Module TTM
             GraphicsA.DrawLine(Pen1, X1, Y1, X1, X3)
             X1 = X1 + KomaL * CharWidth
         Next I
+        Pen1.Dispose()
     End Sub
     Public Sub GetPos(ByVal X As Integer, ByVal Y As Integer, ByRef D As Integer, ByRef H As Integer)
         Dim DX, DY As Integer
