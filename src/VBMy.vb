@@ -1101,7 +1101,7 @@ Module VBMy
             FileClose()
         Catch
             FileClose()
-            MsgOkE(ErrorToString())
+            Throw
         End Try
     End Sub
 
@@ -1166,7 +1166,7 @@ Module VBMy
             FileClose()
         Catch
             FileClose()
-            MsgOkE(ErrorToString())
+            Throw
         End Try
     End Sub
 
@@ -1292,6 +1292,7 @@ Module VBMy
         Dim B As New SolidBrush(System.Drawing.ColorTranslator.FromOle(Color1))
         ' X and Y are character cells, not pixels. Color1 is an OLE colour value.
         GraphicsA.DrawString(A, ScreenFont, B, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        B.Dispose()
     End Sub
 
     Public Sub FillBox(ByVal GX1 As Integer, ByVal GY1 As Integer, ByVal GX2 As Integer, ByVal GY2 As Integer, ByVal Color1 As Integer)
@@ -1299,6 +1300,7 @@ Module VBMy
         ' Both corners are inclusive, hence the + 1. For example, GX1 = 10 and GX2 = 12 fill 3
         ' pixels.
         GraphicsA.FillRectangle(B, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        B.Dispose()
     End Sub
 
     Public Function KNum(ByVal A As Integer) As String
