@@ -163,7 +163,7 @@ Friend Class FormEditSupp
 			D = (X - LineLeft - CharWidth * 3) \ (CharWidth * 5) + 1
 			H = (Y - LineTop - CharHeight) \ CharHeight + 1
 			If X < LineLeft + CharWidth * 3 Or D < 1 Or D > NDay Then Exit Sub
-			If H < 1 Or H > NHour Then Exit Sub
+			If Y < LineTop + CharHeight Or H < 1 Or H > NHour Then Exit Sub
 			Picture1.Select()
 			'表示クリア
 			DrawPos(PD, PH, PicBackColor)

@@ -218,8 +218,8 @@ Friend Class FormEditUse
         D = (X - LineLeft - CharWidth * 3) \ (CharWidth * 5) + 1
         H = (Y - LineTop - CharHeight) \ CharHeight + 1
 
-        If D < 1 Or NDay < D Then Return
-        If H < 1 Or NHour < H Then Return
+        If X < LineLeft + CharWidth * 3 Or D < 1 Or NDay < D Then Return
+        If Y < LineTop + CharHeight Or H < 1 Or NHour < H Then Return
         Me.Activate()
         ' Moving focus first fires Text2_Leave, which saves the old cell before PD and PH change.
         ' The following GetText then does nothing because TextF is already False.

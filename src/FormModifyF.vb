@@ -289,8 +289,8 @@ Friend Class FormModifyF
 		PH = (Y - LineTop - CharHeight) \ CharHeight + 1
 		
 		' A point past the last day or period is ignored before any state changes.
-		If PD < 1 Or NDay < PD Then Exit Sub
-		If PH < 1 Or NHour < PH Then Exit Sub
+		If X < LineLeft + CharWidth * 3 Or PD < 1 Or NDay < PD Then Exit Sub
+		If Y < LineTop + CharHeight Or PH < 1 Or NHour < PH Then Exit Sub
 		
 		GetText()
 		TextF = False
@@ -407,8 +407,8 @@ Friend Class FormModifyF
 			PD = (X - LineLeft - CharWidth * 3) \ (CharWidth * 5) + 1
 			PH = (Y - LineTop - CharHeight) \ CharHeight + 1
 			
-			If PD < 1 Or NDay < PD Then Exit Sub
-			If PH < 1 Or NHour < PH Then Exit Sub
+			If X < LineLeft + CharWidth * 3 Or PD < 1 Or NDay < PD Then Exit Sub
+			If Y < LineTop + CharHeight Or PH < 1 Or NHour < PH Then Exit Sub
 			
 			Me.Activate()
 			Picture2.Select()
