@@ -1630,8 +1630,10 @@ Friend Class FormModifyC
         Height = 3 * CharHeight - 2 * 1
         GraphicsA = Graphics2
         GraphicsA.DrawRectangle(penObj, left, top, width, Height)
-        GraphicsA = Picture2.CreateGraphics()
-        GraphicsA.DrawRectangle(penObj, left, top, width, Height)
+        Using PicGraphics As Graphics = Picture2.CreateGraphics()
+            PicGraphics.DrawRectangle(penObj, left, top, width, Height)
+        End Using
+        penObj.Dispose()
     End Sub
     Private Sub KRight()
         '一覧表の未代入コマの選択を一つ右へ移す

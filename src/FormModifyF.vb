@@ -678,6 +678,9 @@ Friend Class FormModifyF
         
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(Pen, LeftX, TopY, RightX, BottomY)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        Pen.Dispose()
     End Sub
     
     Private Sub DrawPos2(ByVal D As Integer, ByVal H As Integer, ByVal Color1 As Integer)
@@ -695,6 +698,9 @@ Friend Class FormModifyF
         
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(Pen, LeftX, TopY, RightX, BottomY)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        Pen.Dispose()
     End Sub
     
     Private Sub SetText()

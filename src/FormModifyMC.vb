@@ -995,6 +995,7 @@ Friend Class FormModifyMC
             Next
         End If
 
+        P.Dispose()
     End Sub
 
     Private Sub DrawFrameK()
@@ -1015,6 +1016,7 @@ Friend Class FormModifyMC
             X2 = X2 + (KomaL * CharWidth)
         Next
 
+        P.Dispose()
     End Sub
     ''' <summary>
     ''' Draws into the bitmap so the rectangle survives the next Paint, and directly onto the

@@ -1009,6 +1009,7 @@ Friend Class FormModifyMT
                 Y4 = Y4 + CellH
             Next
         End If
+        P1.Dispose()
     End Sub
 #Disable Warning BC42105 ' XML コメント内の値は関数の戻り値として有効ではありません
 #Disable Warning BC42106 ' XML コメント内の値は関数の戻り値として有効ではありません
@@ -1039,6 +1040,7 @@ Friend Class FormModifyMT
             X1 = X1 + KomaL * CharWidth
         Next
 
+        P1.Dispose()
     End Sub
 #Disable Warning BC42105 ' XML コメント内の値は関数の戻り値として有効ではありません
 #Disable Warning BC42106 ' XML コメント内の値は関数の戻り値として有効ではありません
