@@ -128,6 +128,7 @@ Friend Class FormModifyMC
         End If
         If DHChangeF Then
             ColP = 1 : RowP = 1 : ColA = 1 : RowA = 1
+            HScroll1.Value = 1 : VScroll1.Value = 1
         End If
 
         DataL = KomaL
