@@ -732,12 +732,16 @@ Public Class EngineTests
     Public Sub ChangeConditionsOfAMadeTimetable()
         MakeSchool()
         ToMainAndAssign()
-        ' dropping 土, which has lessons, is refused; a new lunch period is taken
+        ' dropping 土, which has lessons, is refused, and 土 shown again keeps its periods; a new
+        ' lunch period is taken
+        Dim Shown As String = Nothing
         UI.OnDialog(Of FormCond)(Sub(F)
                                      F.cmbDay.SelectedIndex = 4
                                      ' its message comes while the dialog is open, so after the answer
                                      F.BeginInvoke(New Action(Sub()
                                                                   F.btnOK.PerformClick()
+                                                                  F.cmbDay.SelectedIndex = 5
+                                                                  Shown = CStr(F.DataGridView1.Rows(5).Cells(0).Value)
                                                                   F.btnCancel.PerformClick()
                                                                   Forget(F)
                                                               End Sub))
@@ -752,6 +756,7 @@ Public Class EngineTests
                    UI.Main.mnuChangeCond.PerformClick()
                    Assert.Matches("^土曜日.時限にコマがあるため、変更できません。$", UI.Messages.Last)
                    Assert.Equal(6, NDay)
+                   Assert.Equal(CStr(DayHour(6)), Shown)
                    UI.Main.mnuChangeCond.PerformClick()
                    Assert.Equal(3, LunchP)
                    Assert.Equal(Before, Snap())

@@ -218,6 +218,14 @@ Public Class FileTests
         UI.Run(Sub() Assert.False(OkF))
         Assert.Equal(1, UI.Messages.Count)
         Assert.Empty(UI.Unexpected)
+        ' An old Ver7 file that ends after its mode is not taken as loaded either.
+        Dim Old As String = TempName("cut.tt1")
+        System.IO.File.WriteAllText(Old, "7.30,0" & vbCrLf & "1" & vbCrLf, SJIS)
+        UI.Fresh()
+        OpenByMenu(Old, DialogResult.OK)
+        UI.Run(Sub() Assert.False(OkF))
+        Assert.Equal(1, UI.Messages.Count)
+        Assert.Empty(UI.Unexpected)
     End Sub
 
     <Fact>

@@ -129,6 +129,8 @@ Public Class GridTests
                    ' 禁止: Space marks day 1 period 1; a cancelled editor leaves the cell alone.
                    UI.OnDialog(Of FormEditSupp)(Sub(F)
                                                     Handler(F, "Picture1_PreviewKeyDown", F.Picture1, New PreviewKeyDownEventArgs(Keys.Space))
+                                                    ' A click on the period names marks nothing.
+                                                    Handler(F, "Picture1_MouseDown", F.Picture1, New MouseEventArgs(MouseButtons.Left, 1, LineLeft + 1, LineTop + 2 * CharHeight + 1, 0))
                                                     F.btnOK.PerformClick()
                                                 End Sub)
                    T.DataGridView1.CurrentCell = T.DataGridView1.Rows(0).Cells(2)
@@ -413,6 +415,10 @@ Public Class GridTests
                    K.pumPaste.PerformClick()
                    K.btnMake.PerformClick()
                    Assert.Equal("山田,国語,1B,1,選A,,,/鈴木,数学,,,,,,/", Grid(A, 5, 6, 8))
+                   ' A meeting of the two takes no elective subject, though 選A stays in its hidden box.
+                   K.chkConf.Checked = True
+                   K.btnMake.PerformClick()
+                   Assert.Equal("山田,国語,*,1,,,,/鈴木,国語,,,,,,/", Grid(A, 7, 8, 8))
                    Assert.Equal(1, UI.Messages.Count)
                    Assert.Empty(UI.Unexpected)
                End Sub)
@@ -481,6 +487,17 @@ Public Class GridTests
                    ' One undo returns the order before the last sort.
                    Edit(UI.Main.mnuUndo)
                    Assert.Equal("鈴木,国語,1A/鈴木,数学,1B/山田,国語,1B/山田,数学,1A/", Grid(A, 1, 4, 3))
+                   ' A linked lesson counts as chosen when a linked row has the chosen class.
+                   Type(A, "", "", "", "", "山田,国語,1A,1", "鈴木,数学,1B,1")
+                   A.DataGridView1.Rows(5).Cells(7).Value = "+"
+                   DropDialogs()
+                   UI.OnDialog(Of FormSelectLabel)(Sub(F)
+                                                       F.List1.SetSelected(0, False)
+                                                       F.List1.SetSelected(1, True)
+                                                       F.btnOK.PerformClick()
+                                                   End Sub)
+                   Click(UI.Main.MenuData, UI.Main.mnuKomaSort, UI.Main.mnuOrderC1)
+                   Assert.Equal("山田,国語,1B/鈴木,数学,1B/山田,国語,1A/鈴木,数学,1B/鈴木,国語,1A/山田,数学,1A/", Grid(A, 1, 6, 3))
                    Assert.Empty(UI.Unexpected)
                    DropDialogs()
                End Sub)
