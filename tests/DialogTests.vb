@@ -1,5 +1,5 @@
 ''' <summary>
-''' The dialogs of issue 8 as a user reaches them from the menus: データの確認 (FormDataError),
+''' The dialogs as a user reaches them from the menus: データの確認 (FormDataError),
 ''' ラベル長の確認 / コマ幅の確認 (FormCheckLen), ラベル長の設定 (FormLabelLen), コマの設定
 ''' (FormDesignKoma), the sub-editors of 割付条件 (FormParaSub) and 時限移動 (FormAssignJigen).
 ''' </summary>

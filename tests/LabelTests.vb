@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 7 on a timetable made from the start: the 表示 windows, the name lists (名前の変更, 順序の変更,
+''' On a timetable made from the start: the 表示 windows, the name lists (名前の変更, 順序の変更,
 ''' マークの設定 with 前戻る/次進む), range jobs and 一括修正 from a list, the confirmation FormSure, and
 ''' the jobs of 未代入コマ with コマデータ.
 ''' </summary>

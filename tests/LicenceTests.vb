@@ -1,5 +1,5 @@
 ''' <summary>
-''' Registration, trial and version check (issue 10) as an unregistered user. Tests only set the
+''' Registration, trial and version check as an unregistered user. Tests only set the
 ''' stored first-start date and the update location, and put them back; none makes the program
 ''' registered.
 ''' </summary>

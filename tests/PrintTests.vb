@@ -1,5 +1,5 @@
 ''' <summary>
-''' データの印刷 and 時間割の印刷 (issue 9). Printing goes to the CUPS PDF printer (README), whose
+''' データの印刷 and 時間割の印刷. Printing goes to the CUPS PDF printer (README), whose
 ''' files land in ~/PDF; the timetable tables sit behind the registration check, so they are
 ''' reached through TTP's own print routines only.
 ''' </summary>
