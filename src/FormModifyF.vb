@@ -327,8 +327,8 @@ Friend Class FormModifyF
 		If LoadF = True Then
 			CheckTextLeave(Text1.Text, 1, 99, I)
 			' WriteF is set only when the value actually differs.
-			If FKyoyou(PosF) <> I Then
-				FKyoyou(PosF) = I
+			If FKyoyou(CurrentF) <> I Then
+				FKyoyou(CurrentF) = I
 				WriteF = True
 			End If
 		End If
@@ -484,7 +484,7 @@ Friend Class FormModifyF
 		Dim T0, P, LeftX, TopY, RightX, BottomY, PrintC As Integer
 		
 		'マーク済みコマのキャンセル
-		CancelMarkedKoma(FNo(PosF))
+		CancelMarkedKoma(PosF)
 		
 		' Periods past the day's last period (DayHour) cannot be blocked or unblocked.
 		If H > DayHour(D) Then Exit Sub

@@ -31,7 +31,7 @@ Public Class LabelTests
                    For Each T As String In Unused : DNT += 1 : DataT(DNT, 1) = T : Next
                    DNC = 2 : DataC(1, 1) = "1A" : DataC(2, 1) = "1B"
                    DNS = 3 : DataS(1, 1) = "国語" : DataS(2, 1) = "数学" : DataS(3, 1) = "英語"
-                   DNF = 1 : DataF(1, 1) = "理科室"
+                   DNF = 2 : DataF(1, 1) = "理科室" : DataF(2, 1) = "音楽室" : DataF(2, 2) = "2"
                    Dim A() As String = {"山田,国語,1A,3", "佐藤,数学,1A,3", "鈴木,英語,1A,2", "山田,国語,1B,3", "佐藤,数学,1B,3", "鈴木,英語,1B,2"}
                    DNA = 6
                    For i = 1 To 6
@@ -137,6 +137,26 @@ Public Class LabelTests
                    Next
                    Assert.Equal(TName(TNo(2)), FormLabelA(1).DataGridView1.Rows(1).Cells(0).Value)
                    Assert.Equal(SName(3), FormLabelA(4).DataGridView1.Rows(2).Cells(0).Value)
+                   ' With the rooms in another order the room table shows and keeps each room's
+                   ' capacity (理科室 1, 音楽室 2), and 固定 beside a marked lesson stays in the room shown.
+                   Dim L As FormLabel = ShowLabel(3, 1, 1)
+                   Click(UI.Main.MenuMain, UI.Main.mnuChangeOrder)
+                   ClickRow(L.DataGridView1, 3, MouseButtons.Left)
+                   Assert.Equal({2, 1}, {FNo(1), FNo(2)})
+                   Dim R As FormModifyF = UI.Forms.FormModifyF
+                   R.Combo1.SelectedIndex = 1
+                   R.Combo1.SelectedIndex = 0
+                   Assert.Equal("2", R.Text1.Text)
+                   Assert.Equal({1, 2}, {FKyoyou(1), FKyoyou(2)})
+                   For D = 1 To NDay
+                       For H = 1 To NHour
+                           If FTable(1, D, H) Mod 100 > 0 Then MovedF(D, H) = 3
+                       Next
+                   Next
+                   R.Combo1.SelectedIndex = 1
+                   R.MenuModify(8)
+                   Assert.Equal(-1, FTable(1, 1, 1) Mod 100)
+                   Assert.Equal("1", R.Text1.Text)
                End Sub)
     End Sub
 
