@@ -609,7 +609,7 @@ NEXTNY:
                 End If
                 YB2 = PageTopP(PageNo)
                 UCol = PageTopQ(PageNo)
-                Do
+                Do While YB2 <= SenBN
                     N2 = UJ(YB2)
                     XX = DBC1(N2)
                     XB2 = DBQ(N2)
@@ -643,7 +643,7 @@ NEXTNY:
                     Next
                     YB2 = YB2 + 1
                     UCol = 0
-                Loop Until YB2 > SenBN
+                Loop
         End Select
     End Sub
     Private Sub PrintMB() '連(横）
@@ -712,7 +712,7 @@ NEXTDAY1:
                         DayE(DaySepN) = ND
                         RowN(DaySepN) = UCol
                         N1 = ND + 1
-                    Loop Until N1 > NDay
+                    Loop Until JisuuF
                     PageN = ((PB - PA + KomaN) \ KomaN) * (DaySepN + 1)
                 End If
                 IX = (PageNo - 1) Mod (DaySepN + 1)

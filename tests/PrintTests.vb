@@ -274,10 +274,14 @@ Public Class PrintTests
     ''' The seven tables through TTP's print routines as FormPrintM's PrintPage runs them (its
     ''' buttons are closed to an unregistered user), days down and across: each previews the pages
     ''' it counts. On A5 no two days fit across, so the teacher overview takes one page per day.
+    ''' Teachers across on a page exactly as tall as their days get the hours line on a strip of its
+    ''' own; the elective list of a school without elective groups prints its titles alone.
     ''' </summary>
     <Fact>
     Public Sub TheSevenTablesPreviewThroughTheirPrintRoutines()
         MakeTimetable()
+        Dim Before = PdfFiles()
+        Dim Rows As Integer
         UI.Run(Sub()
                    Dim Doc As New System.Drawing.Printing.PrintDocument
                    For Each PS As System.Drawing.Printing.PaperSize In Doc.PrinterSettings.PaperSizes
@@ -292,6 +296,7 @@ Public Class PrintTests
                    AddHandler Doc.PrintPage, Sub(S, E)
                                                  PrinterObject = E
                                                  SetPrint(Doc, True)
+                                                 If Rows > 0 Then PrintRowN = Rows
                                                  PrintTTM()
                                              End Sub
                    OutPutNo = 1
@@ -316,7 +321,22 @@ Public Class PrintTests
                    Next
                    Assert.Equal(6, Pages(0))
                    Assert.All(Pages, Sub(N) Assert.True(N > 0))
+                   MenuNo = 1 : WeekVF(1) = True : TNameVF(1) = False
+                   PB = NT
+                   For I = 1 To PB : PP(I) = I : Next
+                   Rows = 1
+                   For D = 1 To NDay : Rows += DayHour(D) * TKomaN(1) : Next
+                   Doc.PrintController = New System.Drawing.Printing.PreviewPrintController
+                   Doc.Print()
+                   Assert.Equal(2, PageN)
+                   Rows = 0
+                   MenuNo = 7 : PB = NC
+                   For I = 1 To PB : PP(I) = I : Next
+                   Doc.PrintController = New System.Drawing.Printing.StandardPrintController
+                   Doc.Print()
                End Sub)
+        Dim Text = PrintedText(Before)
+        Assert.Equal(1, Text.Split("："c).Length - 1)
         Assert.Empty(UI.Unexpected)
     End Sub
 
