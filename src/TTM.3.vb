@@ -431,7 +431,7 @@ Partial Module TTM
                                 GetCSBA(C, S, KS, G)
                                 If CDivideF Then
                                     ' With CDivideF, a class whose lessons of S are all in one
-                                    ' half of the day may not get one in the other half, and this
+                                    ' half of the day may not get another in that half, and this
                                     ' gives code 16.
                                     If SH <= LunchP Then
                                         If KS > 0 And G = 0 Then
